@@ -1,0 +1,57 @@
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents AlwaysOnTopToolButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents colKey As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colValue As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents UpdateToolButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents menuSaveAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuCopyTo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusLabelErrorNumber As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents menuHelpContent As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HelpProviderMain As System.Windows.Forms.HelpProvider
+    Friend WithEvents CopyToToolButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents menuClose As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetupKFieldToolButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SetupCatalogFileToolButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SetupDefinedFieldToolButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SetupInterfaceToolButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SetupKeySettingForStudyToolButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ImageListFlags As System.Windows.Forms.ImageList
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents toolStripFileSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents menuView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuAlwaysOnTop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuSwitchMonitor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents menuToolbar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuStatusbar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuFindAndReplace As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents dgvCharacteristicsData As System.Windows.Forms.DataGridView
+    Friend WithEvents menuQuickFind As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuQuickReplace As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuickFindReplaceButton As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents QuickFindButton As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuickReplaceButton As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ContextMenuCellValue As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents menuForAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuForAllEmpty As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuForAllMarked As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuApplyK2001Rule As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuDefaultRule As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuGMRule As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents menuSepCreateValue As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents menuUpdate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents menuRecentFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripFileSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents menuCheckDuplicationForK2001AfterEdit As ToolStripMenuItem
+    Friend WithEvents menuCheckDuplicationedItems As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
+End Class

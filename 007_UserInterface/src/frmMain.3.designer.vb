@@ -1,0 +1,53 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Study_ToolChangeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Study_SpecialStudyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Study_ColdStartToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblStatusParts As System.Windows.Forms.Label
+    Friend WithEvents lblPcdStatus As System.Windows.Forms.Label
+    Friend WithEvents dgvStatusLastPart As System.Windows.Forms.DataGridView
+    Friend WithEvents btnPause_Continue As System.Windows.Forms.Button
+    Friend WithEvents btnStart As System.Windows.Forms.Button
+    Friend WithEvents btnAbort As System.Windows.Forms.Button
+    Friend WithEvents lblErrorMsg As System.Windows.Forms.Label
+    Friend WithEvents btnInterruptStudy As System.Windows.Forms.Button
+    Friend WithEvents TimerEndProgram As System.Windows.Forms.Timer
+    Friend WithEvents HelpProviderMain As System.Windows.Forms.HelpProvider
+    Friend WithEvents DataGridViewImageColumn1 As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents ContextMenuStripMain As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents StandardProductionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SpecialCheckToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StudyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EMSToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Type1ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Type2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Type3ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MROToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PreRunStudiesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SpecialStudyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OnePieceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FivePieceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProcessCapabilityToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolChangeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColdStartToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents colKey As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDescription As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colValue As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colMandatory As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents colCatalog As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents LanguageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EnglishToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RussianToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImageListFlags As System.Windows.Forms.ImageList
+    Friend WithEvents colPartProgramOrder As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDimId As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colStatusImage As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents colSortStatus As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ToolStripStatusLabelStudyName As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StudyNameToolStripStatusLabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents menuChinese As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuChineseTraditional As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuItalian As System.Windows.Forms.ToolStripMenuItem
+End Class
