@@ -15,10 +15,6 @@ using System.Management;
 
 using Bririvo.Licensing.Clm;
 
-using Microsoft.Web.Services3;
-using Microsoft.Web.Services3.Addressing;
-using Microsoft.Web.Services3.Messaging;
-using Microsoft.Web.Services3.Design;
 
 namespace Bririvo.Licensing.Clm
 {
