@@ -53,4 +53,10 @@ Public Enum CharacteristicTypeEnum
     WI
     ZF
     _M
+    'configurator (005): types with no two-letter counterpart above
+    DI
+    Length
+    Cmm
+    Conicity
+    Profile
 End Enum

@@ -40,6 +40,8 @@ Public Class classKeyField
         PCD_HEADER
         PCD_COMMENT
         MMS
+        'QI_Runtime (006): the part program's GUID, no counterpart above
+        GUID
     End Enum
 
 #End Region
@@ -206,7 +208,7 @@ Public Class classKeyField
     ''' state with the original.
     ''' </summary>
     Public Function Clone() As Object Implements System.ICloneable.Clone
-        Return New classKeyField(strKey, strCustomFieldName, strCatalogNumber, strFieldName, strFieldType, blnMandatory, strMaxLength, strWhereFrom, blnPredefinedValue, blnStatus)
+        Return New classKeyField(strKey, strCustomFieldName, strCatalogNumber, strFieldName, strFieldType, blnMandatory, strMaxLength, strWhereFrom, blnPredefinedValue, blnStatus) With {.Persistence = blnPersistence}
     End Function
 
 

@@ -86,6 +86,76 @@ Public Class classStudy
         'special
         ProcessCapability
         SpecialStudy
+
+        'operator program (007): study types with no counterpart above
+        NOREFMEAS
+        CGRR
+        SPCCPU
+        SPCCAU
+        CONTSERIES
+        STREAMSERIES
+        NormalLogFinishUDSeries
+        NormalTucFinishUDSeries
+        JumbledLogFinishUDSeries
+        JumbledTucFinishUDSeries
+        JumbledTucFrontUDSeries
+        JumbledLogFrontUDSeries
+        JumbledTucBackUDSeries
+        JumbledLogBackUDSeries
+        Reproducibility
+        StabilityTrial
+        StabilityLinearity
+        LinearityTrial
+        TrialLinearityStability
+        OnlySetup
+        OnlyLegacyData
+        MeasurementUncertaintyGUM
+        GehaltsreiheGUM
+        Gehaltsreihe
+        HoleDiameterGauge
+        VDA5_Stability
+        VDA5_Resolution
+        VDA5_OnePartRepeatability
+        VDA5_Type1
+        VDA5_Linearity
+        Four_MtCD
+        Four_MtHD
+        Four_MtKD
+
+        'QI_Runtime (006): study modes it accepts and study types its export tests, with no counterpart above
+        WeldetroDataFileName
+        QDataFileID
+        WerkstueckID
+        WerkstueckName
+        WerkstueckBezeichnung
+        pcdItem010
+        pcdItem020
+        pcdItem021
+        pcdItem030
+        pcdItem040
+        pcdItem041
+        pcdItem042
+        pcdItem043
+        pcdItem050
+        pcdItem060
+        pcdItem080
+        pcdItem090
+        pcdItem120
+        CHECKING_VERIFICATION_SCRAP_RECUT
+        SETTING_AND_RESETTING_CALIBRATING
+        REWORK_REPAIR
+        DF_CHECKLIST
+        DF_GO_NO_GO_GAGE
+        DF_PASS_NOT_PASS_GAGE
+        PGE_LTS_TO_MOVE_A_MODEL
+        DF_ASSEMBLY_CHECK
+        DF_DIMENSIONAL_PATTERN
+        BEX
+        FIRST_SAMPLE_INSPECTION_REPORT_FORM_226B
+        GAGE_REPEATABILITY_AND_REPRODUCIBILITY_STUDY_GRR
+        AP
+        EI
+        RI
     End Enum
 
 #End Region

@@ -175,6 +175,9 @@ Option Compare Text
         PartProgramFolder
         UserInterface
         DefaultFolder
+        ScheduleFolder
+        'QI_Runtime (006): the folder of the trace, no counterpart above
+        TraceFolderLocation
     End Enum
 
     Public Enum EnumWriteFileMode
@@ -210,6 +213,11 @@ Option Compare Text
         ''' </summary>
         Date_
         Time_
+        'configurator (005): date and time formats with no counterpart above
+        HH_MM
+        MM
+        MM_DD
+        MM_DD_HH_MM_SS
     End Enum
 
     Public Enum EnumSeparator

@@ -76,7 +76,7 @@ Public Class FindReplaceManager
 
       ' False counts only fully visible rows, so a partly shown last row counts as off-screen.
       Dim nDisplayableRowCount As Integer = dataGridView.DisplayedRowCount(False) 'the count of completely displayable rows
-      Dim nFirstDisplayedRowIndex As Integer = dataGridView.FirstDisplayedCell.RowIndex 'the index of the first displayed row
+      Dim nFirstDisplayedRowIndex As Integer = dataGridView.FirstDisplayedScrollingRowIndex 'the index of the first displayed row (Mono leaves FirstDisplayedCell unset)
 
       'Check if the displaying of the found cell need to be adjusted.
       If newCell.RowIndex < nFirstDisplayedRowIndex Or newCell.RowIndex > nFirstDisplayedRowIndex + nDisplayableRowCount - 1 Then
@@ -449,6 +449,8 @@ Public Class FindReplaceManager
       ' Only the cell highlighted by the last successful FindNext is changed. Otherwise this just
       ' searches on.
       If m_FoundItem Then
+         ' Ends the edit FindNext began first, so committing it later cannot put the old text back.
+         dataGridView.EndEdit()
          'Get cell from cell collection
          Dim newCell As DataGridViewCell = m_FoundCellItem.Cell
 
@@ -575,7 +577,7 @@ Public Class FindReplaceManager
 
                      Else
                         'for normal TextBox
-                        cell.Value = cell.Value.Replace(searchText, replaceText)
+                        cell.Value = cell.Value.Replace(FindStringWithNoMatchCase(cell.Value, searchText), replaceText)
                         replacedCount += 1
 
                      End If
@@ -588,7 +590,7 @@ Public Class FindReplaceManager
                'All replacing in the options for NO match whole word
                If findOption.MatchCase = True Then
                   'The replacing options for match case
-                  If cellValue.ToUpper.Contains(searchText.ToUpper) And Not (cell.ReadOnly) Then
+                  If cellValue.Contains(searchText) And Not (cell.ReadOnly) Then
 
                      If IsCellComboBoxType(cell) Then
 
@@ -614,7 +616,7 @@ Public Class FindReplaceManager
 
                Else
                   'The replacing options for NO match case
-                  If cellValue.Contains(searchText) And Not (cell.ReadOnly) Then
+                  If cellValue.ToUpper.Contains(searchText.ToUpper) And Not (cell.ReadOnly) Then
 
                      If IsCellComboBoxType(cell) Then
 
@@ -630,7 +632,7 @@ Public Class FindReplaceManager
 
                      Else
                         'for normal TextBox
-                        cell.Value = cell.Value.Replace(searchText, replaceText)
+                        cell.Value = cell.Value.Replace(FindStringWithNoMatchCase(cell.Value, searchText), replaceText)
                         replacedCount += 1
 
                      End If

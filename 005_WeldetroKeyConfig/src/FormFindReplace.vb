@@ -232,7 +232,7 @@ Public Class FormFindReplace
         End If
 
         ' Both texts are trimmed before the replace, but the history keeps the untrimmed text.
-        m_FindReplaceManager.Replace(cboFindWhat.Text.Trim, cboReplaceWith.Text.Trim, New FindOptions(chkMatchWholeWord.Checked, chkMatchCase.Checked, chkSearchUp.Checked), GetActiveDataGridView)
+        m_FindReplaceManager.Replace(cboFindWhat.Text.Trim, cboReplaceWith.Text.Trim, New FindOptions(chkMatchCase.Checked, chkMatchWholeWord.Checked, chkSearchUp.Checked), GetActiveDataGridView)
 
         If gValidateManualInput Then
             ' After a replace, only the characteristics grid of the WELDETRO data is checked for K2001
@@ -271,7 +271,7 @@ Public Class FormFindReplace
             m_LastReplaceItem = cboReplaceWith.Text
         End If
 
-        Dim counter As Integer = m_FindReplaceManager.ReplaceAll(cboFindWhat.Text.Trim, cboReplaceWith.Text.Trim, New FindOptions(chkMatchWholeWord.Checked, chkMatchCase.Checked, chkSearchUp.Checked), GetActiveDataGridView)
+        Dim counter As Integer = m_FindReplaceManager.ReplaceAll(cboFindWhat.Text.Trim, cboReplaceWith.Text.Trim, New FindOptions(chkMatchCase.Checked, chkMatchWholeWord.Checked, chkSearchUp.Checked), GetActiveDataGridView)
 
         If gValidateManualInput Then
             If m_FindDataGridViewType = FindDateGirdViewTypeEnum.WELDETROData And cboLookin.SelectedIndex = 0 Then

@@ -15,7 +15,7 @@ Public Class frmInterfaceSetup
         If LabelDefaultFolder.Text = "" Then
             ' With no path shown, the browser opens at My Computer instead of its own starting
             ' folder.
-            myFolderBrowserDialog1.RootFolder = Environment.SpecialFolder.MyComputer
+            myFolderBrowserDialog1.RootFolder = System.Environment.SpecialFolder.MyComputer
         Else
             ' A non-empty label preselects that path in the browser.
             myFolderBrowserDialog1.SelectedPath = LabelDefaultFolder.Text
@@ -45,11 +45,11 @@ Public Class frmInterfaceSetup
 
         'Set the values
         If RadioButtonPartProgramFolder.Checked Then
-            WeldetroInterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.Partprogram_Folder
+            WeldetroInterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.PartProgramFolder
         ElseIf RadioButtonUserInterface.Checked Then
-            WeldetroInterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.User_Interface
+            WeldetroInterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.UserInterface
         ElseIf RadioButtonDefaultFolder.Checked Then
-            WeldetroInterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.Default_Folder
+            WeldetroInterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.DefaultFolder
         End If
 
         ' The default folder path is saved even when another folder option is chosen, so it
@@ -69,15 +69,15 @@ Public Class frmInterfaceSetup
         ' When neither radio button is checked, WeldetroFileType is left at the new object's initial
         ' value.
         If RadioButtonDFQ.Checked Then
-            WeldetroInterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.dfq
+            WeldetroInterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFQ
         ElseIf RadioButtonDfdDfx.Checked Then
-            WeldetroInterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.dfd
+            WeldetroInterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFD_DFX
         End If
 
         If RadioButtonAttribute255.Checked Then
-            WeldetroInterfaceSettings.Attribute = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumAttribute.Attr255
+            WeldetroInterfaceSettings.Attribute = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumAttribute.A_255
         ElseIf RadioButtonAttribute256.Checked Then
-            WeldetroInterfaceSettings.Attribute = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumAttribute.Attr256
+            WeldetroInterfaceSettings.Attribute = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumAttribute.A_256
         End If
 
         If CheckBoxUse4DigitsCounter.Checked Then
@@ -111,7 +111,7 @@ Public Class frmInterfaceSetup
             Case 1
                 WeldetroInterfaceSettings.FileNameSegment1 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM
             Case 2
-                WeldetroInterfaceSettings.FileNameSegment1 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM_SS
+                WeldetroInterfaceSettings.FileNameSegment1 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Time_
             Case 3
                 WeldetroInterfaceSettings.FileNameSegment1 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.MM
             Case 4
@@ -128,7 +128,7 @@ Public Class frmInterfaceSetup
             Case 1
                 WeldetroInterfaceSettings.FileNameSegment2 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM
             Case 2
-                WeldetroInterfaceSettings.FileNameSegment2 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM_SS
+                WeldetroInterfaceSettings.FileNameSegment2 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Time_
             Case 3
                 WeldetroInterfaceSettings.FileNameSegment2 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.MM
             Case 4
@@ -145,7 +145,7 @@ Public Class frmInterfaceSetup
             Case 1
                 WeldetroInterfaceSettings.FileNameSegment3 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM
             Case 2
-                WeldetroInterfaceSettings.FileNameSegment3 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM_SS
+                WeldetroInterfaceSettings.FileNameSegment3 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Time_
             Case 3
                 WeldetroInterfaceSettings.FileNameSegment3 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.MM
             Case 4
@@ -162,7 +162,7 @@ Public Class frmInterfaceSetup
             Case 1
                 WeldetroInterfaceSettings.FileNameSegment4 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM
             Case 2
-                WeldetroInterfaceSettings.FileNameSegment4 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM_SS
+                WeldetroInterfaceSettings.FileNameSegment4 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Time_
             Case 3
                 WeldetroInterfaceSettings.FileNameSegment4 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.MM
             Case 4
@@ -179,7 +179,7 @@ Public Class frmInterfaceSetup
             Case 1
                 WeldetroInterfaceSettings.FileNameSegment5 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM
             Case 2
-                WeldetroInterfaceSettings.FileNameSegment5 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM_SS
+                WeldetroInterfaceSettings.FileNameSegment5 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Time_
             Case 3
                 WeldetroInterfaceSettings.FileNameSegment5 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.MM
             Case 4
@@ -194,17 +194,17 @@ Public Class frmInterfaceSetup
         ' other than these six strings, including an empty box, is saved as Empty. These strings
         ' must stay identical to the ones LoadSettings writes back into the box.
         If ComboBoxSeparator.Text = "-" Then
-            WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.Dash
+            WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.OneHyphen
         ElseIf ComboBoxSeparator.Text = "--" Then
-            WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.DoubleDash
+            WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.TwoHyphens
         ElseIf ComboBoxSeparator.Text = "---" Then
-            WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.TripleDash
+            WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.ThreeHyphens
         ElseIf ComboBoxSeparator.Text = "_" Then
-            WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.Underscore
+            WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.OneUnderline
         ElseIf ComboBoxSeparator.Text = "__" Then
-            WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.DoubleUnderscore
+            WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.TwoUnderlines
         ElseIf ComboBoxSeparator.Text = "___" Then
-            WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.TripleUnderscore
+            WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.ThreeUnderlines
         Else
             WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.Empty
         End If
@@ -283,19 +283,19 @@ Public Class frmInterfaceSetup
         ' The enabled states are set here as well as through Checked, because assigning False to a
         ' radio button that is already unchecked raises no CheckedChanged. The default-folder
         ' handler would then not run. If no value matches, the designer defaults stay in place.
-        If WeldetroInterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.Partprogram_Folder Then
+        If WeldetroInterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.PartProgramFolder Then
             RadioButtonPartProgramFolder.Checked = True
             RadioButtonUserInterface.Checked = False
             RadioButtonDefaultFolder.Checked = False
             LabelDefaultFolder.Enabled = False
             ButtonSearchDefaultFolder.Enabled = False
-        ElseIf WeldetroInterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.User_Interface Then
+        ElseIf WeldetroInterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.UserInterface Then
             RadioButtonPartProgramFolder.Checked = False
             RadioButtonUserInterface.Checked = True
             RadioButtonDefaultFolder.Checked = False
             LabelDefaultFolder.Enabled = False
             ButtonSearchDefaultFolder.Enabled = False
-        ElseIf WeldetroInterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.Default_Folder Then
+        ElseIf WeldetroInterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.DefaultFolder Then
             RadioButtonPartProgramFolder.Checked = False
             RadioButtonUserInterface.Checked = False
             RadioButtonDefaultFolder.Checked = True
@@ -317,15 +317,15 @@ Public Class frmInterfaceSetup
         ' Neither file type radio button is checked by the designer. If the loaded value matches
         ' neither, both stay unchecked, and a later OK leaves WeldetroFileType at the new object's
         ' initial value.
-        If WeldetroInterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.dfq Then
+        If WeldetroInterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFQ Then
             RadioButtonDFQ.Checked = True
-        ElseIf WeldetroInterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.dfd Then
+        ElseIf WeldetroInterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFD_DFX Then
             RadioButtonDfdDfx.Checked = True
         End If
 
         ' Any value other than Attr255 shows as 256 here, while saving maps each radio button to
         ' its own value.
-        If WeldetroInterfaceSettings.Attribute = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumAttribute.Attr255 Then
+        If WeldetroInterfaceSettings.Attribute = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
             RadioButtonAttribute255.Checked = True
         Else
             RadioButtonAttribute256.Checked = True
@@ -346,7 +346,7 @@ Public Class frmInterfaceSetup
         ' value select index 0.
         If WeldetroInterfaceSettings.FileNameSegment1 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM Then
             ComboBoxFileName1.SelectedIndex = 1
-        ElseIf WeldetroInterfaceSettings.FileNameSegment1 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM_SS Then
+        ElseIf WeldetroInterfaceSettings.FileNameSegment1 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Time_ Then
             ComboBoxFileName1.SelectedIndex = 2
         ElseIf WeldetroInterfaceSettings.FileNameSegment1 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.MM Then
             ComboBoxFileName1.SelectedIndex = 3
@@ -360,7 +360,7 @@ Public Class frmInterfaceSetup
 
         If WeldetroInterfaceSettings.FileNameSegment2 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM Then
             ComboBoxFileName2.SelectedIndex = 1
-        ElseIf WeldetroInterfaceSettings.FileNameSegment2 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM_SS Then
+        ElseIf WeldetroInterfaceSettings.FileNameSegment2 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Time_ Then
             ComboBoxFileName2.SelectedIndex = 2
         ElseIf WeldetroInterfaceSettings.FileNameSegment2 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.MM Then
             ComboBoxFileName2.SelectedIndex = 3
@@ -374,7 +374,7 @@ Public Class frmInterfaceSetup
 
         If WeldetroInterfaceSettings.FileNameSegment3 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM Then
             ComboBoxFileName3.SelectedIndex = 1
-        ElseIf WeldetroInterfaceSettings.FileNameSegment3 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM_SS Then
+        ElseIf WeldetroInterfaceSettings.FileNameSegment3 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Time_ Then
             ComboBoxFileName3.SelectedIndex = 2
         ElseIf WeldetroInterfaceSettings.FileNameSegment3 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.MM Then
             ComboBoxFileName3.SelectedIndex = 3
@@ -388,7 +388,7 @@ Public Class frmInterfaceSetup
 
         If WeldetroInterfaceSettings.FileNameSegment4 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM Then
             ComboBoxFileName4.SelectedIndex = 1
-        ElseIf WeldetroInterfaceSettings.FileNameSegment4 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM_SS Then
+        ElseIf WeldetroInterfaceSettings.FileNameSegment4 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Time_ Then
             ComboBoxFileName4.SelectedIndex = 2
         ElseIf WeldetroInterfaceSettings.FileNameSegment4 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.MM Then
             ComboBoxFileName4.SelectedIndex = 3
@@ -402,7 +402,7 @@ Public Class frmInterfaceSetup
 
         If WeldetroInterfaceSettings.FileNameSegment5 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM Then
             ComboBoxFileName5.SelectedIndex = 1
-        ElseIf WeldetroInterfaceSettings.FileNameSegment5 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.HH_MM_SS Then
+        ElseIf WeldetroInterfaceSettings.FileNameSegment5 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Time_ Then
             ComboBoxFileName5.SelectedIndex = 2
         ElseIf WeldetroInterfaceSettings.FileNameSegment5 = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.MM Then
             ComboBoxFileName5.SelectedIndex = 3
@@ -414,17 +414,17 @@ Public Class frmInterfaceSetup
             ComboBoxFileName5.SelectedIndex = 0
         End If
 
-        If WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.Dash Then
+        If WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.OneHyphen Then
             ComboBoxSeparator.Text = "-"
-        ElseIf WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.DoubleDash Then
+        ElseIf WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.TwoHyphens Then
             ComboBoxSeparator.Text = "--"
-        ElseIf WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.TripleDash Then
+        ElseIf WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.ThreeHyphens Then
             ComboBoxSeparator.Text = "---"
-        ElseIf WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.Underscore Then
+        ElseIf WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.OneUnderline Then
             ComboBoxSeparator.Text = "_"
-        ElseIf WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.DoubleUnderscore Then
+        ElseIf WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.TwoUnderlines Then
             ComboBoxSeparator.Text = "__"
-        ElseIf WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.TripleUnderscore Then
+        ElseIf WeldetroInterfaceSettings.FileNameSeparator = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.ThreeUnderlines Then
             ComboBoxSeparator.Text = "___"
         Else
             ' An unknown separator value clears the box, which saves back as Empty.

@@ -48,8 +48,10 @@ Partial Public Class frmKFieldSetup
             End If
         End If
     End Sub
+    Private Sub frmKFieldSetup_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        e.Cancel = Not CloseWindow()
+    End Sub
     Private Sub frmKFieldSetup_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        CloseWindow()
         ' The main window is made visible again once this form has closed.
         frmMain.Visible = True
     End Sub
@@ -101,7 +103,7 @@ Partial Public Class frmKFieldSetup
         m_FindReplaceForm.Show(Me)
     End Sub
     Private Sub menuQuickReplace_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuQuickReplace.Click, QuickReplaceButton.Click
-        m_FindReplaceForm = New FormFindReplace(Me, FindReplaceModeEnum.FindMode, FindDateGirdViewTypeEnum.KFieldData)
+        m_FindReplaceForm = New FormFindReplace(Me, FindReplaceModeEnum.ReplaceMode, FindDateGirdViewTypeEnum.KFieldData)
         m_FindReplaceForm.Show(Me)
     End Sub
     Private Sub menuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuExit.Click, ToolButtonExit.Click
@@ -149,6 +151,27 @@ Partial Public Class frmKFieldSetup
         Dim mystring As String = dgvKFieldList.Rows(myMouseLocation.RowIndex).Cells(myMouseLocation.ColumnIndex).Value
         For i As Integer = 0 To dgvKFieldList.Rows.Count - 1
             If dgvKFieldList.Rows(i).Cells(myMouseLocation.ColumnIndex).Selected = True And _
+                dgvKFieldList.Rows(i).Cells(myMouseLocation.ColumnIndex).ReadOnly = False Then
+                dgvKFieldList.Rows(i).Cells(myMouseLocation.ColumnIndex).Value = mystring
+            End If
+        Next
+        Me.Cursor = Cursors.Default
+    End Sub
+    Private Sub dgvContext_TextCol_ValueForAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvContextMenuWhereFrom_ValueForAll.Click
+        Me.Cursor = Cursors.WaitCursor
+        Dim mystring As String = dgvKFieldList.Rows(myMouseLocation.RowIndex).Cells(myMouseLocation.ColumnIndex).Value
+        For i As Integer = 0 To dgvKFieldList.Rows.Count - 1
+            If dgvKFieldList.Rows(i).Cells(myMouseLocation.ColumnIndex).ReadOnly = False Then
+                dgvKFieldList.Rows(i).Cells(myMouseLocation.ColumnIndex).Value = mystring
+            End If
+        Next
+        Me.Cursor = Cursors.Default
+    End Sub
+    Private Sub dgvContext_TextCol_ValueForAllEmpty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvContextMenuWhereFrom_ValueForAllEmpty.Click
+        Me.Cursor = Cursors.WaitCursor
+        Dim mystring As String = dgvKFieldList.Rows(myMouseLocation.RowIndex).Cells(myMouseLocation.ColumnIndex).Value
+        For i As Integer = 0 To dgvKFieldList.Rows.Count - 1
+            If dgvKFieldList.Rows(i).Cells(myMouseLocation.ColumnIndex).FormattedValue = "" And _
                 dgvKFieldList.Rows(i).Cells(myMouseLocation.ColumnIndex).ReadOnly = False Then
                 dgvKFieldList.Rows(i).Cells(myMouseLocation.ColumnIndex).Value = mystring
             End If
@@ -271,11 +294,11 @@ Partial Public Class frmKFieldSetup
             ' The full path chosen is written to, but only the file name is remembered below. The
             ' config record assumes the file is in the Settings folder.
             Dim mySaveFileName As String = .FileName
+            myXMLFileName = FileManager.GetFileName(mySaveFileName)  'mark that there is a file to save
             SaveDataGrid()
             gMyKeyList.XMLSerializeKeyFields(mySaveFileName) 'save xml file
 
             Me.Text = myDialogTitle & "  ---  " & mySaveFileName 'reset title
-            myXMLFileName = FileManager.GetFileName(mySaveFileName)  'mark that there is a file to save
 
             Dim tmpKeyConfig As New PcdWeldetro_ObjectLibrary.classKeyConfigFile
             With tmpKeyConfig
@@ -285,22 +308,24 @@ Partial Public Class frmKFieldSetup
             End With
             ' Makes this file the one reopened the next time the form loads.
             My.Settings.strLastWeldetroConfigFileName = myXMLFileName
-            If gListOfKeyConfigFiles.Search(myXMLFileName).KeyConfigFileName <> FileManager.GetSystemVisibleDataPath & "\Settings\" & myXMLFileName Then
+            If gListOfKeyConfigFiles.Search(myXMLFileName).KeyConfigFileName <> myXMLFileName Then
                 gListOfKeyConfigFiles.Add(tmpKeyConfig)
             End If
         End With
         Me.Cursor = Cursors.Default
         myDirtyFlag = False
     End Sub
-    Private Sub CloseWindow()
+    Private Function CloseWindow() As Boolean
         ' Commits the cell being edited first, so that edit counts toward the dirty flag before
         ' the prompt.
         dgvKFieldList.EndEdit()
         If myDirtyFlag = True Then 'there are unsaved changes
-            ' This runs from FormClosed, so the close cannot be stopped. Only Yes saves, and No
-            ' and Cancel both close without saving.
-            If MessageBox.Show(gRM.GetString("sSaveCurrentChanges"), gRM.GetString("sSave"), MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, _
-                            MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
+            ' This runs from FormClosing. Only Yes saves, No closes without saving, and Cancel
+            ' keeps the window open.
+            Dim answer As DialogResult = MessageBox.Show(gRM.GetString("sSaveCurrentChanges"), gRM.GetString("sSave"), MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, _
+                            MessageBoxDefaultButton.Button1)
+            If answer = System.Windows.Forms.DialogResult.Cancel Then Return False
+            If answer = System.Windows.Forms.DialogResult.Yes Then
                 If myXMLFileName = "" Then
                     SaveAs()
                 Else
@@ -308,7 +333,8 @@ Partial Public Class frmKFieldSetup
                 End If
             End If
         End If
-    End Sub
+        Return True
+    End Function
 #End Region
 
 #Region "Helper functions"
@@ -349,9 +375,6 @@ Partial Public Class frmKFieldSetup
 
             gMyKeyList = CollectionKeyFields.XmlDeserializeKeyFields(FileName)
             gMyKeyList = UpdateKFieldListMatchingSupportKFieldList(gMyKeyList)
-            ' The synced list is written straight back to the opened file, so keys no longer
-            ' supported are dropped from the file on open even if the user never saves.
-            gMyKeyList.XMLSerializeKeyFields(FileName)
             myXMLFileName = FileManager.GetFileName(FileName)
 
             If Not gMyKeyList Is Nothing And gMyKeyList.Count > 0 Then

@@ -181,14 +181,22 @@ Partial Public Class frmKFieldSetup
 
             ' Context menu for colWhereFrom
             Dim myCM_WhereFrom As New ContextMenuStrip
-            ' WhereFrom offers only the action for marked rows, with no action for all rows.
+            With dgvContextMenuWhereFrom_ValueForAll
+                .Text = gRM.GetString("sContextMenu_ForAll")
+                .Name = "ValueForAll"
+            End With
             With dgvContextMenuWhereFrom_ValueForAllMarked
                 .Text = gRM.GetString("sContextMenu_ForAllMarked")
                 .Name = "ValueForAllMarked"
             End With
+            With dgvContextMenuWhereFrom_ValueForAllEmpty
+                .Text = gRM.GetString("sContextMenu_ForAllEmpty")
+                .Name = "ValueForAllEmpty"
+            End With
             With myCM_WhereFrom
-
+                .Items.Add(dgvContextMenuWhereFrom_ValueForAll)
                 .Items.Add(dgvContextMenuWhereFrom_ValueForAllMarked)
+                .Items.Add(dgvContextMenuWhereFrom_ValueForAllEmpty)
             End With
             .Columns("colWhereFrom").ContextMenuStrip = myCM_WhereFrom
 

@@ -110,7 +110,7 @@ Partial Public Class frmKFieldSetup
 
                     ' The cell receives the enum member name as text, here "Setup". That is the
                     ' same string form as the UI_1, UI_2 and UI_3 values compared above.
-                    newrow.Cells("colWhereFrom").Value = classKeyField.EnumWhereFromValues.Setup.ToString
+                    newrow.Cells("colWhereFrom").Value = classKeyField.EnumWhereFromValues.PCD_DIM.ToString
                     newrow.Cells("colWhereFrom").Style.BackColor = Color.LightGray
                     newrow.Cells("colWhereFrom").ReadOnly = True
 
@@ -129,7 +129,7 @@ Partial Public Class frmKFieldSetup
                     newrow.Cells("colCatalog").Style.BackColor = Color.LightGray
                     newrow.Cells("colCatalog").ReadOnly = True
 
-                    newrow.Cells("colWhereFrom").Value = classKeyField.EnumWhereFromValues.Setup.ToString
+                    newrow.Cells("colWhereFrom").Value = classKeyField.EnumWhereFromValues.PCD_DIM.ToString
                     newrow.Cells("colWhereFrom").Style.BackColor = Color.LightGray
                     newrow.Cells("colWhereFrom").ReadOnly = True
 
@@ -148,7 +148,7 @@ Partial Public Class frmKFieldSetup
                     newrow.Cells("colCatalog").Style.BackColor = Color.LightGray
                     newrow.Cells("colCatalog").ReadOnly = True
 
-                    newrow.Cells("colWhereFrom").Value = classKeyField.EnumWhereFromValues.None.ToString
+                    newrow.Cells("colWhereFrom").Value = classKeyField.EnumWhereFromValues.SYST.ToString
                     newrow.Cells("colWhereFrom").Style.BackColor = Color.LightGray
                     newrow.Cells("colWhereFrom").ReadOnly = True
 
@@ -204,7 +204,7 @@ Partial Public Class frmKFieldSetup
                     newrow.Cells("colCatalog").Style.BackColor = Color.LightGray
                     newrow.Cells("colCatalog").ReadOnly = True
 
-                    newrow.Cells("colWhereFrom").Value = classKeyField.EnumWhereFromValues.None.ToString
+                    newrow.Cells("colWhereFrom").Value = classKeyField.EnumWhereFromValues.SYST.ToString
                     newrow.Cells("colWhereFrom").Style.BackColor = Color.LightGray
                     newrow.Cells("colWhereFrom").ReadOnly = True
 

@@ -47,40 +47,40 @@ Partial Public Class frmKFieldSetup
         Dim strValue As String = CStr(cellWhereFrom.FormattedValue)
 
         ' With Option Compare Text, these string comparisons ignore case.
-        If Header And Not strValue = classKeyField.EnumWhereFromValues.Header.ToString Then
-            cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.Header.ToString)
+        If Header And Not strValue = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString Then
+            cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.PCD_HEADER.ToString)
         End If
 
-        If Trace And Not strValue = classKeyField.EnumWhereFromValues.Trace.ToString Then
-            cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.Trace.ToString)
+        If Trace And Not strValue = classKeyField.EnumWhereFromValues.TRACE.ToString Then
+            cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.TRACE.ToString)
         End If
 
-        If Dimension And Not strValue = classKeyField.EnumWhereFromValues.Dimension.ToString Then
-            cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.Dimension.ToString)
+        If Dimension And Not strValue = classKeyField.EnumWhereFromValues.PCD_DIM.ToString Then
+            cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.PCD_DIM.ToString)
         End If
 
-        If System And Not strValue = classKeyField.EnumWhereFromValues.System.ToString Then
-            cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.System.ToString)
+        If System And Not strValue = classKeyField.EnumWhereFromValues.SYST.ToString Then
+            cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.SYST.ToString)
         End If
 
         ' UserInterface, InspectionPlan and InspectionPart are removed together, and only when the
         ' current value is none of the three. If it is any of them, all three stay.
-        If UserInterface And Not strValue = classKeyField.EnumWhereFromValues.UserInterface.ToString Then
-            If Not strValue = classKeyField.EnumWhereFromValues.InspectionPlan.ToString Then
-                If Not strValue = classKeyField.EnumWhereFromValues.InspectionPart.ToString Then
-                    cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.UserInterface.ToString)
-                    cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.InspectionPlan.ToString)
-                    cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.InspectionPart.ToString)
+        If UserInterface And Not strValue = classKeyField.EnumWhereFromValues.UI_1.ToString Then
+            If Not strValue = classKeyField.EnumWhereFromValues.UI_2.ToString Then
+                If Not strValue = classKeyField.EnumWhereFromValues.UI_3.ToString Then
+                    cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.UI_1.ToString)
+                    cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.UI_2.ToString)
+                    cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.UI_3.ToString)
                 End If
             End If
         End If
 
-        If Config And Not strValue = classKeyField.EnumWhereFromValues.Config.ToString Then
-            cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.Config.ToString)
+        If Config And Not strValue = classKeyField.EnumWhereFromValues.WELDETRO_CFG.ToString Then
+            cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.WELDETRO_CFG.ToString)
         End If
 
-        If Comment And Not strValue = classKeyField.EnumWhereFromValues.Comment.ToString Then
-            cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.Comment.ToString)
+        If Comment And Not strValue = classKeyField.EnumWhereFromValues.PCD_COMMENT.ToString Then
+            cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.PCD_COMMENT.ToString)
         End If
 
         If MMS And Not strValue = classKeyField.EnumWhereFromValues.MMS.ToString Then
@@ -98,7 +98,7 @@ Partial Public Class frmKFieldSetup
         CurrentKey.Key = Key
         CurrentKey.CustomFieldName = CustFieldName
         ' With eNull, Catalog is left unset on the new key.
-        If Not Catalog = classWeldetroMainCatalog.EnumWeldetroCatalogNames.eNull Then
+        If Not Catalog = classWeldetroMainCatalog.EnumWeldetroCatalogNames.No_Catalog_Selected Then
             CurrentKey.Catalog = Catalog.ToString
         End If
 

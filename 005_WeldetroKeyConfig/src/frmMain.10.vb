@@ -65,6 +65,7 @@ Partial Public Class frmMain
             maImageColumn = New DataGridViewImageColumn
 			With maImageColumn
 				.Name = "CmdTypePicture"
+				.CellTemplate = New ImageCell ' Mono inserts a cell assigned by index instead of replacing it, so rows start with ImageCells
 				.HeaderText = gRM.GetString("sType")
 			End With
 			dgvCharacteristicsData.Columns.Add(maImageColumn)
@@ -196,9 +197,9 @@ Partial Public Class frmMain
 		For i = 3 To gMyKeyList.Count - 1
 			MyProgressBar.Value = i
  
-			' Only active keys from these four sources are shown; inactive keys and keys from any
+			' Only active keys from these sources are shown; inactive keys and keys from any
 			' other source are ignored.
-			If gMyKeyList(i).Status = True And (gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.fmMasterDataFromExcelForm.ToString Or gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.fmExtractedValueFromPRF.ToString Or gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.fmMeasurementPlanDataFromExcelForm.ToString Or gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.fmCharacteristicsDataFromExcelForm.ToString) Then
+			If gMyKeyList(i).Status = True And (gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.WELDETRO_CFG.ToString Or gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.TRACE.ToString Or gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString Or gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.PCD_DIM.ToString Or gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.PCD_COMMENT.ToString) Then
                 strKey = gMyKeyList(i).Key
 				Desc = gMyKeyList(i).FieldName
 				Name = gMyKeyList(i).CustomFieldName
@@ -293,11 +294,11 @@ Partial Public Class frmMain
                     dgrRowPartData.Cells(1).ReadOnly = False
                     ' Values coming from the PRF or from the measurement plan are filled in
                     ' elsewhere, so the user may edit only the remaining sources.
-                    If gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.fmExtractedValueFromPRF.ToString Then
+                    If gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.TRACE.ToString Then
                         dgrRowPartData.Cells(1).Style.BackColor = Me.m_ColorManager.TraceValueCellBackColor
                         dgrRowPartData.Cells(1).ReadOnly = True
 
-                    ElseIf gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.fmMeasurementPlanDataFromExcelForm.ToString Then
+                    ElseIf gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString Then
                         dgrRowPartData.Cells(1).Style.BackColor = Me.m_ColorManager.PCDHeaderCellBackColor
                         dgrRowPartData.Cells(1).ReadOnly = True
 
@@ -318,7 +319,7 @@ Partial Public Class frmMain
                     End If
                     ' Characteristic keys extracted from the PRF get no column at all, unlike part
                     ' keys from the same source, which get a read-only row.
-                    If (gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.fmExtractedValueFromPRF.ToString) Then
+                    If (gMyKeyList(i).WhereFrom = classKeyField.EnumWhereFromValues.TRACE.ToString) Then
                         Continue For 'Const exmaple K2201
                     End If
 

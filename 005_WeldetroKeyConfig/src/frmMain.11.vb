@@ -77,7 +77,7 @@ Partial Public Class frmMain
                         Dim characteristicsRow As System.Windows.Forms.DataGridViewRow = dgvCharacteristicsData.Rows(newRowIndex)
 
                         'Explicit added for resorting the icons
-                        characteristicsRow.Cells(2) = New ImageCell
+                        If Not TypeOf characteristicsRow.Cells(2) Is ImageCell Then characteristicsRow.Cells(2) = New ImageCell
 
                         With characteristicsRow
                             .Cells("CmdCounter").Value = charData.CmdCounter
@@ -113,11 +113,11 @@ Partial Public Class frmMain
                                 End If
 
                                 If (dgvCharacteristicsData.Columns(characteristicsCell.ColumnIndex).Name = "K2002") Then
-                                    ' When the K2002 key is set to come from specifications, the
+                                    ' When the K2002 key is set to come from the part comment, the
                                     ' stored value is used unchanged. Otherwise the value is PcdId
                                     ' followed by the features joined with dots, e.g. PcdId "P1"
                                     ' and Feat1 "X" give "P1.X".
-                                    If gMyKeyList.Search("K2002").WhereFrom = classKeyField.EnumWhereFromValues.specifications.ToString Then
+                                    If gMyKeyList.Search("K2002").WhereFrom = classKeyField.EnumWhereFromValues.PCD_COMMENT.ToString Then
                                         characteristicsCell.Value = charData.K2002
                                     ElseIf charData.Feat1 <> "" And charData.Feat2 <> "" And charData.Feat3 <> "" Then
                                         characteristicsCell.Value = charData.PcdId & "." & charData.Feat1 & "." & charData.Feat2 & "." & charData.Feat3
@@ -263,7 +263,7 @@ Partial Public Class frmMain
         Dim intSortType As Integer
 
         'Explicit added for resorting the icons
-        characteristicsRow.Cells(2) = New ImageCell
+        If Not TypeOf characteristicsRow.Cells(2) Is ImageCell Then characteristicsRow.Cells(2) = New ImageCell
 
         With characteristicsRow
             .Cells("CmdCounter").Value = chardata.CmdCounter
@@ -419,7 +419,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub RemoveCharacteristicDataFromRows(ByVal charData As classCharacteristicData)
-        For Each Datarow As DataGridViewRow In dgvCharacteristicsData.Rows
+        For Each Datarow As DataGridViewRow In dgvCharacteristicsData.Rows.Cast(Of DataGridViewRow).ToList() ' a copy: Mono's row enumerator fails once a row is removed
             ' A row matches only when both the UID and the axis letters taken from PcdId are
             ' equal, so one UID can own several rows, one per axis. String comparisons here are
             ' case-insensitive.
@@ -443,11 +443,11 @@ Partial Public Class frmMain
 
                 Datarow.Cells("K2001").Value = charData.K2001
                 Datarow.Cells("K2002").Value = charData.K2002
-                Datarow.Cells("K2101").Value = charData.K2101
-                Datarow.Cells("K2112").Value = charData.K2112
-                Datarow.Cells("K2113").Value = charData.K2113
-                Datarow.Cells("K2110").Value = charData.K2110
-                Datarow.Cells("K2111").Value = charData.K2111
+                If dgvCharacteristicsData.Columns.Contains("K2101") Then Datarow.Cells("K2101").Value = charData.K2101
+                If dgvCharacteristicsData.Columns.Contains("K2112") Then Datarow.Cells("K2112").Value = charData.K2112
+                If dgvCharacteristicsData.Columns.Contains("K2113") Then Datarow.Cells("K2113").Value = charData.K2113
+                If dgvCharacteristicsData.Columns.Contains("K2110") Then Datarow.Cells("K2110").Value = charData.K2110
+                If dgvCharacteristicsData.Columns.Contains("K2111") Then Datarow.Cells("K2111").Value = charData.K2111
                 ' K2213 is written only when that column exists and a value is set. The other
                 ' K-columns are overwritten even when their value is Nothing.
                 If (dgvCharacteristicsData.Columns.Contains("K2213") = True And charData.K2213 IsNot Nothing) Then

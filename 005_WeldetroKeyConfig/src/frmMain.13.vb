@@ -185,18 +185,18 @@ Partial Public Class frmMain
                                         ' Under Option Compare Text these letter comparisons
                                         ' ignore case. D and DF map to DF, R and PR to DI, and A
                                         ' and PA to AN. Any letter not listed becomes undefined.
-                                        .CharacteristicType = CharacteristicTypeEnum.X
+                                        .CharacteristicType = CharacteristicTypeEnum.LX
                                         ' dimension is Y -> location
                                     Case "Y"
-                                        .CharacteristicType = CharacteristicTypeEnum.Y
+                                        .CharacteristicType = CharacteristicTypeEnum.LY
                                         ' dimension is Z -> location
                                     Case "Z"
-                                        .CharacteristicType = CharacteristicTypeEnum.Z
+                                        .CharacteristicType = CharacteristicTypeEnum.LZ
                                         ' dimension is DF -> Distance self
                                     Case "D"
-                                        .CharacteristicType = CharacteristicTypeEnum.DF
+                                        .CharacteristicType = CharacteristicTypeEnum.CD
                                     Case "DF"
-                                        .CharacteristicType = CharacteristicTypeEnum.DF
+                                        .CharacteristicType = CharacteristicTypeEnum.CD
                                         ' diameter
                                     Case "R"
                                         .CharacteristicType = CharacteristicTypeEnum.DI
@@ -207,7 +207,7 @@ Partial Public Class frmMain
                                     Case "PA"
                                         .CharacteristicType = CharacteristicTypeEnum.AN
                                     Case "RN"
-                                        .CharacteristicType = CharacteristicTypeEnum.RN
+                                        .CharacteristicType = CharacteristicTypeEnum.RD
                                     Case "FL"
                                         .CharacteristicType = CharacteristicTypeEnum.FL
                                     Case "ST"
@@ -216,7 +216,7 @@ Partial Public Class frmMain
                                     Case "TP"
                                         .CharacteristicType = CharacteristicTypeEnum.TP
                                     Case Else
-                                        .CharacteristicType = CharacteristicTypeEnum.undefined
+                                        .CharacteristicType = CharacteristicTypeEnum._M
 
                                 End Select
                                 ' overwrites predefined values for nominal precision and resolution (PCD no longer uses digits)
@@ -418,18 +418,18 @@ Partial Public Class frmMain
                                 Select Case Nominal
                                     ' dimension is X -> location
                                     Case "X"
-                                        .CharacteristicType = CharacteristicTypeEnum.X
+                                        .CharacteristicType = CharacteristicTypeEnum.LX
                                     ' dimension is Y -> location
                                     Case "Y"
-                                        .CharacteristicType = CharacteristicTypeEnum.Y
+                                        .CharacteristicType = CharacteristicTypeEnum.LY
                                     ' dimension is Z -> location
                                     Case "Z"
-                                        .CharacteristicType = CharacteristicTypeEnum.Z
+                                        .CharacteristicType = CharacteristicTypeEnum.LZ
                                     ' dimension is DF -> Distance self
                                     Case "D"
-                                        .CharacteristicType = CharacteristicTypeEnum.DF
+                                        .CharacteristicType = CharacteristicTypeEnum.CD
                                     Case "DF"
-                                        .CharacteristicType = CharacteristicTypeEnum.DF
+                                        .CharacteristicType = CharacteristicTypeEnum.CD
                                     ' diameter
                                     Case "R"
                                         .CharacteristicType = CharacteristicTypeEnum.DI
@@ -440,7 +440,7 @@ Partial Public Class frmMain
                                     Case "PA"
                                         .CharacteristicType = CharacteristicTypeEnum.AN
                                     Case "RN"
-                                        .CharacteristicType = CharacteristicTypeEnum.RN
+                                        .CharacteristicType = CharacteristicTypeEnum.RD
                                     Case "FL"
                                         .CharacteristicType = CharacteristicTypeEnum.FL
                                     Case "ST"
@@ -449,7 +449,7 @@ Partial Public Class frmMain
                                     Case "TP"
                                         .CharacteristicType = CharacteristicTypeEnum.TP
                                     Case Else
-                                        .CharacteristicType = CharacteristicTypeEnum.undefined
+                                        .CharacteristicType = CharacteristicTypeEnum._M
 
                                 End Select
 

@@ -39,6 +39,7 @@ Partial Public Class frmMain
             ' Returns 0 when the registry value is missing, which means minus tolerances get their
             ' sign flipped.
             intRegMinusolShowNeg = gPcdApp.GetRegistryInt("Option", "MinusTolShowNeg", 0)
+            minTolShowNeg = intRegMinusolShowNeg
 
             Dim listOfDefinedFieldContents As CollectionDefinedFieldContents = New CollectionDefinedFieldContents
             ' The file name is built from the language code. For example, a language of "en" gives
@@ -104,7 +105,7 @@ Partial Public Class frmMain
                 Dim prozent As Integer = (MyProgressBar.Value / MyProgressBar.Maximum) * 100
                 UpdateStatusMessage(gRM.GetString("sReadDimensionData") & " (" & prozent.ToString & "%)...")
                 ' DoEvents lets the status text and progress bar repaint during the loop.
-                Application.DoEvents()
+                System.Windows.Forms.Application.DoEvents()
 
                 gPcdCmd = gPcdCmds.Item(CInt(i))
 
@@ -236,47 +237,47 @@ Partial Public Class frmMain
                             Select Case gPcdDim.AxisLetter
 
                                 Case "X"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeX
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.LX
 
                                 Case "Y"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeY
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.LY
 
                                 Case "Z"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeZ
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.LZ
 
                                 Case "D"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeD
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.CD
 
                                 Case "DF"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeD
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.CD
 
                                 Case "R"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeR
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.DI
 
                                 Case "PR"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeR
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.DI
 
                                 Case "A"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeA
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.AN
 
                                 Case "PA"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeA
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.AN
 
                                 Case "RN"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeRN
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.RD
 
                                 Case "FL"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeFL
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.FL
 
                                 Case "ST"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeST
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.ST
 
                                 Case "TP"
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeTP
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.TP
 
                                 Case Else
                                     'For all else, set it to an Unknown Characteristic
-                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeNone
+                                    dimDataClass.CharacteristicType = CharacteristicTypeEnum._M
 
                             End Select
 
@@ -494,43 +495,43 @@ Partial Public Class frmMain
                                 Select Case gPcdCmd.GetFieldValue(ENUM_FIELD_TYPES.FTAxis, intDataTypeCount)
 
                                     Case "X"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeX
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.LX
 
                                     Case "Y"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeY
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.LY
 
                                     Case "Z"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeZ
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.LZ
 
                                     Case "D"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeD
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.CD
 
                                     Case "DF"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeD
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.CD
 
                                     Case "R"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeR
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.DI
 
                                     Case "PR"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeR
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.DI
 
                                     Case "A"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeA
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.AN
 
                                     Case "PA"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeA
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.AN
 
                                     Case "RN"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeRN
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.RD
 
                                     Case "FL"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeFL
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.FL
 
                                     Case "ST"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeST
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.ST
 
                                     Case "TP"
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeTP
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.TP
 
                                     Case "M"
                                         ' An "M" axis has no fixed type; it takes its type from
@@ -539,7 +540,7 @@ Partial Public Class frmMain
 
                                     Case Else
                                         'For all else, set it to an Unknown Characteristic
-                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum.PcdChrTypeNone
+                                        dimDataClass.CharacteristicType = CharacteristicTypeEnum._M
 
                                 End Select
 
@@ -615,9 +616,9 @@ Partial Public Class frmMain
                     traCmd = gPcdCmd.TraceFieldCommand()
 
                     ' Trace fields are only taken when their key is configured to come from the
-                    ' dimension source. Any other key is ignored here, even if its name is listed
+                    ' trace source. Any other key is ignored here, even if its name is listed
                     ' below.
-                    If gMyKeyList.Search(CStr(traCmd.Name)).WhereFrom = PcdWeldetro_ObjectLibrary.classKeyField.EnumWhereFromValues.Dimension.ToString Then
+                    If gMyKeyList.Search(CStr(traCmd.Name)).WhereFrom = PcdWeldetro_ObjectLibrary.classKeyField.EnumWhereFromValues.TRACE.ToString Then
 
                         Select Case traCmd.Name
 

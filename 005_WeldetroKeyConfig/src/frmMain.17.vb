@@ -13,37 +13,37 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function ConvertToGMCharacteristicType(ByVal pcdmisType As PCDLRN.OBTYPE) As PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum
 
-        Dim myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.SpecificValuesNeeded
+        Dim myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum._M
 
         Select Case pcdmisType
             Case PCDLRN.OBTYPE.PCDLRN_BASICDIAMETER
-                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Diameter
+                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.DI
             Case PCDLRN.OBTYPE.PCDLRN_BASICCIRCLE
-                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Diameter
+                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.DI
             Case PCDLRN.OBTYPE.PCDLRN_BASICWIDTH
                 myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Length
             Case PCDLRN.OBTYPE.PCDLRN_BASICROUNDNESS
-                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Roundness
+                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.RD
             Case PCDLRN.OBTYPE.PCDLRN_LOCATIONALCIR
-                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Position
+                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.TP
             Case PCDLRN.OBTYPE.PCDLRN_LOCATIONALPOINT
                 myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Cmm
             Case PCDLRN.OBTYPE.PCDLRN_LOCATIONALSPHERE
                 myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Cmm
             Case PCDLRN.OBTYPE.PCDLRN_LOCATIONALWIDTH
-                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Position
+                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.TP
             Case PCDLRN.OBTYPE.PCDLRN_FORMPARALLELISM
-                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.FormAndPosition
+                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.PA
             Case PCDLRN.OBTYPE.PCDLRN_FORMPERPENDICULAR
-                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Perpendicularity
+                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.PE
             Case PCDLRN.OBTYPE.PCDLRN_FORMFLATNESS
-                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Flatness
+                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.FL
             Case PCDLRN.OBTYPE.PCDLRN_FORMCYLINDER
-                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Cylindricity
+                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.CY
             Case PCDLRN.OBTYPE.PCDLRN_FORMANGULARITY
-                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Angularity
+                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.AN
             Case PCDLRN.OBTYPE.PCDLRN_FORMSQUARENESS
-                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Roundness
+                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.RD
             Case PCDLRN.OBTYPE.PCDLRN_FORMCONICAL
                 myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Conicity
             Case PCDLRN.OBTYPE.PCDLRN_FORMPROFILE

@@ -207,6 +207,8 @@ Partial Public Class frmMain
 
             ' Save user settings on Properties form
             My.Settings.Save()
+        Else
+            e.Cancel = True
         End If
 
     End Sub
@@ -354,7 +356,7 @@ Partial Public Class frmMain
 
         ' K1001, K1002 and K1004 are copied from the part only when their key is configured to
         ' come from the active part program. Only the first grid row whose key matches is updated.
-        If gMyKeyList.Search("K1001").WhereFrom = classKeyField.EnumWhereFromValues.PcdmisActive.ToString Then
+        If gMyKeyList.Search("K1001").WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString Then
             myPartDataList.K1001 = gPcdPart.SerialNumber
             For Each myDataGridCurrentRow As DataGridViewRow In dgvPartData.Rows
                 If myDataGridCurrentRow.Cells(0).FormattedValue = "K1001" Then
@@ -364,7 +366,7 @@ Partial Public Class frmMain
             Next
         End If
 
-        If gMyKeyList.Search("K1002").WhereFrom = classKeyField.EnumWhereFromValues.PcdmisActive.ToString Then
+        If gMyKeyList.Search("K1002").WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString Then
             myPartDataList.K1002 = gPcdPart.PartName
             For Each myDataGridCurrentRow As DataGridViewRow In dgvPartData.Rows
                 If myDataGridCurrentRow.Cells(0).FormattedValue = "K1002" Then
@@ -374,7 +376,7 @@ Partial Public Class frmMain
             Next
         End If
 
-        If gMyKeyList.Search("K1004").WhereFrom = classKeyField.EnumWhereFromValues.PcdmisActive.ToString Then
+        If gMyKeyList.Search("K1004").WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString Then
             myPartDataList.K1004 = gPcdPart.RevisionNumber
             For Each myDataGridCurrentRow As DataGridViewRow In dgvPartData.Rows
                 If myDataGridCurrentRow.Cells(0).FormattedValue = "K1004" Then
@@ -612,10 +614,10 @@ Partial Public Class frmMain
         PathWeldetroFile = FileName.DirectoryName
         OldWeldetroFileName = FileName.Name
 
-        ' Dropping the last 13 characters removes ".WeldetroData.xml". For example,
+        ' Dropping the last 17 characters removes ".WeldetroData.xml". For example,
         ' "Bracket.WeldetroData.xml" gives "Bracket", so the companion files become "Bracket.cad" and
-        ' "Bracket.prg". A name shorter than 13 characters throws here.
-        SpareNameLetters = FileName.Name.Remove(FileName.Name.Length - 13, 13)
+        ' "Bracket.prg". A name shorter than 17 characters throws here.
+        SpareNameLetters = FileName.Name.Remove(FileName.Name.Length - 17, 17)
         CADFileName = SpareNameLetters + ".cad"
         PrgFilename = SpareNameLetters + ".prg"
 
@@ -637,7 +639,7 @@ Partial Public Class frmMain
             End If
 
             If Not File.Exists(PathWeldetroFile + "\" + PrgFilename) Then
-                System.Windows.Forms.MessageBox.Show(gRM.GetString("sPartProgramNotExist"), gRM.GetString("Error"))
+                System.Windows.Forms.MessageBox.Show(gRM.GetString("sPartProgramNotExist"), gRM.GetString("sError"))
             End If
         End If
     End Sub
@@ -656,9 +658,9 @@ Partial Public Class frmMain
         PartFileNameWithoutExtension = PartFileNameWithoutExtension.Substring(0, PartFileNameWithoutExtension.Length - 4)
 
         WeldetroDataFileNameWithoutExtension = FileManager.GetFileName(gWeldetroDataFileName)
-        ' Dropping the last 13 characters removes ".WeldetroData.xml" from the data file name, so it
+        ' Dropping the last 17 characters removes ".WeldetroData.xml" from the data file name, so it
         ' can be compared with the part name, which had 4 characters stripped above.
-        WeldetroDataFileNameWithoutExtension = WeldetroDataFileNameWithoutExtension.Substring(0, WeldetroDataFileNameWithoutExtension.Length - 13)
+        WeldetroDataFileNameWithoutExtension = WeldetroDataFileNameWithoutExtension.Substring(0, WeldetroDataFileNameWithoutExtension.Length - 17)
 
         ' Both the folder and the base name must match, and case is ignored. For example,
         ' "C:\P\Bracket.prg" matches "c:\p\BRACKET.WeldetroData.xml".

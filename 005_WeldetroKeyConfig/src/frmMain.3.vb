@@ -335,11 +335,11 @@ Partial Public Class frmMain
     Private Function GetHelpFileLocation(ByVal culture As String) As String
         ' The result is the folder of the executable plus a language folder. For example,
         ' C:\App\Tool.exe with "de-DE" gives C:\App\de.
-        Return Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf("\")) & "\" & GetLanguageFolderNameFromCultureString(culture)
+        Return Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf(IO.Path.DirectorySeparatorChar)) & "\" & GetLanguageFolderNameFromCultureString(culture)
     End Function
 
     Private Function GetNeutralHelpFileLocation() As String
-        Return Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf("\")) & "\" & GetLanguageFolderNameFromCultureString("")
+        Return Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf(IO.Path.DirectorySeparatorChar)) & "\" & GetLanguageFolderNameFromCultureString("")
     End Function
 
     Public Function GetHelpFullFileName() As String
@@ -560,8 +560,8 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Only seven language items are reset and checked here. Any other culture leaves every one of
-    ''' them unchecked.
+    ''' All fourteen language items are reset, then the one for the culture is checked. Any other
+    ''' culture leaves every one of them unchecked.
     ''' </summary>
     Private Sub UpdateLanguageMenuItem(ByVal cultureString As String)
         menuEnglish.Checked = False
@@ -571,6 +571,13 @@ Partial Public Class frmMain
         menuSpanish.Checked = False
         menuPortuguese.Checked = False
         menuTurkish.Checked = False
+        menuItalian.Checked = False
+        menuFrench.Checked = False
+        menuJapanese.Checked = False
+        menuKorean.Checked = False
+        menuSwedish.Checked = False
+        menuPolish.Checked = False
+        menuChineseTraditional.Checked = False
 
 
         If cultureString = "en-US" Then
@@ -587,6 +594,20 @@ Partial Public Class frmMain
             menuPortuguese.Checked = True
         ElseIf cultureString = "tr-TR" Then
             menuTurkish.Checked = True
+        ElseIf cultureString = "it-IT" Then
+            menuItalian.Checked = True
+        ElseIf cultureString = "fr-FR" Then
+            menuFrench.Checked = True
+        ElseIf cultureString = "ja-JP" Then
+            menuJapanese.Checked = True
+        ElseIf cultureString = "ko-KR" Then
+            menuKorean.Checked = True
+        ElseIf cultureString = "sv-SE" Then
+            menuSwedish.Checked = True
+        ElseIf cultureString = "pl-PL" Then
+            menuPolish.Checked = True
+        ElseIf cultureString = "zh-CHT" Then
+            menuChineseTraditional.Checked = True
         End If
 
     End Sub
@@ -605,6 +626,8 @@ Partial Public Class frmMain
         For Each col In Me.dgvCharacteristicsData.Columns
             col.ContextMenuStrip = ContextMenuCellValue
         Next
+        ' Mono opens only the grid's own menu, not a column's.
+        Me.dgvCharacteristicsData.ContextMenuStrip = ContextMenuCellValue
 
     End Sub
     ''' <summary>

@@ -11,7 +11,6 @@ Partial Public Class frmMain
 #End Region
 
 #Region "Win Api Declaration"
-    Private Declare Auto Function FindWindow Lib "user32" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
 #End Region
 
 #Region "Context Menu Actions"
@@ -157,7 +156,7 @@ Partial Public Class frmMain
                     'v2.3    @02 so that you can use copy and paste to set the value for all marked cells
                     'v2.0
                     'v2.2
-                    If dgvCharacteristicsData.Columns(colIndex).Name = "FileName" Then
+                    If dgvCharacteristicsData.Columns(colIndex).Name = "FileNumber" Then
                         filename = dgvCharacteristicsData.Rows(rowIdx).Cells(colIndex).Value.ToString
                         dgvCharacteristicsData.Rows(rowIdx).Cells(colIndex).Value = origValue
                         dgvCharacteristicsData.Rows(rowIdx).Cells("OrderInFile").Value = posCounter + 1
@@ -184,6 +183,8 @@ Partial Public Class frmMain
             VerifyDuplicationsForK2001()
         ElseIf dgvCharacteristicsData.Columns(colIndex).Name = "FileNumber" Then
             'v2.2: reset the OrderInFile
+            ' Until a file number is typed in (CellValidating), the column's own items are the list.
+            If collFileNumber Is Nothing Then collFileNumber = CType(dgvCharacteristicsData.Columns("FileNumber"), DataGridViewComboBoxColumn).Items.Cast(Of String).ToArray()
             For j = 0 To collFileNumber.Length - 1
                 posCounter = 0
                 For i = 0 To dgvCharacteristicsData.Rows.Count - 1

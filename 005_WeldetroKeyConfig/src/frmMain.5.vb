@@ -563,11 +563,11 @@ Partial Public Class frmMain
         Me.dgvCharacteristicsData.Columns.Item("LTol").ReadOnly = True
 
         '  Lock down the columns that QDasconfigurator cannot use.
-        Me.dgvCharacteristicsData.Columns.Item("K2101").ReadOnly = True
-        Me.dgvCharacteristicsData.Columns.Item("K2110").ReadOnly = True
-        Me.dgvCharacteristicsData.Columns.Item("K2111").ReadOnly = True
-        Me.dgvCharacteristicsData.Columns.Item("K2112").ReadOnly = True
-        Me.dgvCharacteristicsData.Columns.Item("K2113").ReadOnly = True
+        If Me.dgvCharacteristicsData.Columns.Contains("K2101") Then Me.dgvCharacteristicsData.Columns.Item("K2101").ReadOnly = True
+        If Me.dgvCharacteristicsData.Columns.Contains("K2110") Then Me.dgvCharacteristicsData.Columns.Item("K2110").ReadOnly = True
+        If Me.dgvCharacteristicsData.Columns.Contains("K2111") Then Me.dgvCharacteristicsData.Columns.Item("K2111").ReadOnly = True
+        If Me.dgvCharacteristicsData.Columns.Contains("K2112") Then Me.dgvCharacteristicsData.Columns.Item("K2112").ReadOnly = True
+        If Me.dgvCharacteristicsData.Columns.Contains("K2113") Then Me.dgvCharacteristicsData.Columns.Item("K2113").ReadOnly = True
     End Sub
 
 End Class

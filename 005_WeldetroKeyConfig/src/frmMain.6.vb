@@ -80,7 +80,7 @@ Partial Public Class frmMain
 
                 ' Pending window messages are processed here so the status text and progress bar
                 ' repaint during a long load.
-                Application.DoEvents()
+                System.Windows.Forms.Application.DoEvents()
 
                 UpdateErrorCounterOnStatusbar()
 
@@ -96,10 +96,10 @@ Partial Public Class frmMain
                         .Cells("CmdCounter").Value = intDimCounter
                         .Cells("UID").Value = myCharData.UID
 
-                        ' The plain cell is swapped for an ImageCell before its value is set, so
+                        ' The cell is an ImageCell (the column's template, else swapped in), so
                         ' the DirectCast below succeeds. SortType carries the group number
                         ' returned through the ByRef argument.
-                        .Cells("CmdTypePicture") = New ImageCell()
+                        If Not TypeOf .Cells("CmdTypePicture") Is ImageCell Then .Cells("CmdTypePicture") = New ImageCell()
                         .Cells("CmdTypePicture").Value = ConvertCmdTypeToPicture(myCharData.CmdType, intSortType)
                         DirectCast(.Cells("CmdTypePicture"), ImageCell).SortType = intSortType
 

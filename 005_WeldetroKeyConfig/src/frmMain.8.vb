@@ -254,15 +254,15 @@ Partial Public Class frmMain
         If myCurCharacteristicsCollection Is Nothing Then Return DifferenceFoundInWeldeTroDataAndPro
 
         ' start by reading header data from the part program file
-        If ((gMyKeyList.Search("K1001").WhereFrom = classKeyField.EnumWhereFromValues.PCMM.ToString) AndAlso (myPartDataList.K1001 <> gPcdPart.SerialNumber)) Then
+        If ((gMyKeyList.Search("K1001").WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString) AndAlso (myPartDataList.K1001 <> gPcdPart.SerialNumber)) Then
             IsHeaderInfoModified = True
             DifferenceFoundInWeldeTroDataAndPro = True
         End If
-        If ((gMyKeyList.Search("K1002").WhereFrom = classKeyField.EnumWhereFromValues.PCMM.ToString) AndAlso (myPartDataList.K1002 <> gPcdPart.PartName)) Then
+        If ((gMyKeyList.Search("K1002").WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString) AndAlso (myPartDataList.K1002 <> gPcdPart.PartName)) Then
             IsHeaderInfoModified = True
             DifferenceFoundInWeldeTroDataAndPro = True
         End If
-        If ((gMyKeyList.Search("K1004").WhereFrom = classKeyField.EnumWhereFromValues.PCMM.ToString) AndAlso (myPartDataList.K1004 <> gPcdPart.RevisionNumber)) Then
+        If ((gMyKeyList.Search("K1004").WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString) AndAlso (myPartDataList.K1004 <> gPcdPart.RevisionNumber)) Then
             IsHeaderInfoModified = True
             DifferenceFoundInWeldeTroDataAndPro = True
         End If

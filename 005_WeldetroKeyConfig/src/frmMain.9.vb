@@ -18,7 +18,7 @@ Partial Public Class frmMain
         ' Option Compare Text makes these comparisons case-insensitive, so a case-only change is
         ' not listed. And evaluates both sides, so myPartDataList must be set even for keys not
         ' taken from the header.
-        If gMyKeyList.Search("K1001").WhereFrom = classKeyField.EnumWhereFromValues.Header.ToString And Not myPartDataList.K1001 = gPcdPart.SerialNumber Then
+        If gMyKeyList.Search("K1001").WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString And Not myPartDataList.K1001 = gPcdPart.SerialNumber Then
             tmpHeaderItem = New HeaderItem
             With tmpHeaderItem
                 .Name = "K1001"
@@ -28,7 +28,7 @@ Partial Public Class frmMain
             tmpList.Add(tmpHeaderItem)
         End If
 
-        If gMyKeyList.Search("K1002").WhereFrom = classKeyField.EnumWhereFromValues.Header.ToString And Not myPartDataList.K1002 = gPcdPart.PartName Then
+        If gMyKeyList.Search("K1002").WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString And Not myPartDataList.K1002 = gPcdPart.PartName Then
             tmpHeaderItem = New HeaderItem
             With tmpHeaderItem
                 .Name = "K1002"
@@ -38,7 +38,7 @@ Partial Public Class frmMain
             tmpList.Add(tmpHeaderItem)
         End If
 
-        If gMyKeyList.Search("K1004").WhereFrom = classKeyField.EnumWhereFromValues.Header.ToString And Not myPartDataList.K1004 = gPcdPart.RevisionNumber Then
+        If gMyKeyList.Search("K1004").WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString And Not myPartDataList.K1004 = gPcdPart.RevisionNumber Then
             tmpHeaderItem = New HeaderItem
             With tmpHeaderItem
                 .Name = "K1004"

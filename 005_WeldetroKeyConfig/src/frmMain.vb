@@ -97,9 +97,10 @@ Partial Public Class frmMain
     ''' result is IntPtr.Zero when no top-level window matches, so callers must test for that before
     ''' using the handle.
     ''' </summary>
-    Private Declare Auto Function FindWindow Lib "user32" _
-        (ByVal lpClassName As String, _
+    <System.Runtime.InteropServices.DllImport("user32", CharSet:=System.Runtime.InteropServices.CharSet.Auto)> _
+    Private Shared Function FindWindow(ByVal lpClassName As String, _
         ByVal lpWindowName As String) As IntPtr
+    End Function
 #End Region
 
 

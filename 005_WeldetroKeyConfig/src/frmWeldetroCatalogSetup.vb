@@ -114,7 +114,7 @@ Public Class frmWeldetroCatalogSetup
             ' With no folder in the path, or a folder that no longer exists, browsing starts in My
             ' Documents.
             If (initialDir = String.Empty) Or (Not Directory.Exists(initialDir)) Then
-                .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+                .InitialDirectory = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments)
             Else
                 .InitialDirectory = initialDir
             End If

@@ -1,8 +1,10 @@
 Imports System.Runtime.InteropServices
 Imports System.Windows.Forms
 Module modPcdFunction
-    Private Declare Auto Function FindWindow Lib "user32" (ByVal lpClassName As String, _
+    <DllImport("user32", CharSet:=CharSet.Auto)> _
+    Private Function FindWindow(ByVal lpClassName As String, _
                ByVal lpWindowName As String) As IntPtr
+    End Function
     ''' <summary>
     ''' Window class used only to detect an already running PC-DMIS instance.
     ''' </summary>

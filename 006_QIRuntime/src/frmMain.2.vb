@@ -127,7 +127,7 @@ Partial Public Class frmMain
                         ' gives "255" or "256" according to the interface's Attribute setting.
                         If pcdCmd.Marked = True Then
                             If pcdCmd.Skipped = True Then
-                                If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                                If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                     .K0002 = "255"
                                 Else
                                     .K0002 = "256"
@@ -136,7 +136,7 @@ Partial Public Class frmMain
                                 .K0002 = "0"
                             End If
                         Else
-                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                 .K0002 = "255"
                             Else
                                 .K0002 = "256"
@@ -161,7 +161,7 @@ Partial Public Class frmMain
                             ' This method therefore carries on with the following records and rows
                             ' after the dialog is dismissed, and the same holds for every later
                             ' Exit call.
-                            Application.Exit()
+                            System.Windows.Forms.Application.Exit()
                         End If
                     End If
 
@@ -209,7 +209,7 @@ Partial Public Class frmMain
                         secondaryClass.K0001 = FormatDoubleAsString(ConvertStringToDouble(pcdCmd.GetFieldValue(ENUM_FIELD_TYPES.iFIELD_fcCHARACTERISTIC2, 1)), intDecimalPlaces)
                         If pcdCmd.Marked = True Then
                             If pcdCmd.Skipped = True Then
-                                If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                                If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                     secondaryClass.K0002 = "255"
                                 Else
                                     secondaryClass.K0002 = "256"
@@ -218,7 +218,7 @@ Partial Public Class frmMain
                                 secondaryClass.K0002 = "0"
                             End If
                         Else
-                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                 secondaryClass.K0002 = "255"
                             Else
                                 secondaryClass.K0002 = "256"
@@ -229,7 +229,7 @@ Partial Public Class frmMain
                             If AddValuesToWeldetroDataList(secondaryClass) = False Then
                                 SendMessageToPcdmisStatusBar("QI_Runtime throws error message: Improvement of the Q-DAS XML file is required, Abort of the measurement routine is suggested.")
                                 MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & gRM.GetString("sImproveWeldetroXMLFile") & vbCrLf & gRM.GetString("sSuggestAbort"), "ReadFeatureControlFrameCommand", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                Application.Exit()
+                                System.Windows.Forms.Application.Exit()
                             End If
                         End If
 
@@ -265,7 +265,7 @@ Partial Public Class frmMain
                         datumClass.K0001 = FormatDoubleAsString(ConvertStringToDouble(pcdCmd.GetFieldValue(ENUM_FIELD_TYPES.iFIELD_fcCHARACTERISTIC2, 2)), intDecimalPlaces) 'rev 2.06
                         If pcdCmd.Marked = True Then
                             If pcdCmd.Skipped = True Then
-                                If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                                If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                     datumClass.K0002 = "255"
                                 Else
                                     datumClass.K0002 = "256"
@@ -274,7 +274,7 @@ Partial Public Class frmMain
                                 datumClass.K0002 = "0"
                             End If
                         Else
-                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                 datumClass.K0002 = "255"
                             Else
                                 datumClass.K0002 = "256"
@@ -284,7 +284,7 @@ Partial Public Class frmMain
                             If AddValuesToWeldetroDataList(datumClass) = False Then
                                 SendMessageToPcdmisStatusBar("QI_Runtime throws error message: Improvement of the Q-DAS XML file is required, Abort of the measurement routine is suggested.")
                                 MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & gRM.GetString("sImproveWeldetroXMLFile") & vbCrLf & gRM.GetString("sSuggestAbort"), "ReadFeatureControlFrameCommand", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                Application.Exit()
+                                System.Windows.Forms.Application.Exit()
                             End If
 
                         End If
@@ -364,7 +364,7 @@ Partial Public Class frmMain
                             unitFlatValectorClass.K0001 = FormatDoubleAsString(ConvertStringToDouble(pcdCmd.GetFieldValue(ENUM_FIELD_TYPES.iFIELD_fcFEAT2TOL_Act, intIndexCount)), intDecimalPlaces)
                             If pcdCmd.Marked = True Then
                                 If pcdCmd.Skipped = True Then
-                                    If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                                    If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                         unitFlatValectorClass.K0002 = "255"
                                     Else
                                         unitFlatValectorClass.K0002 = "256"
@@ -373,7 +373,7 @@ Partial Public Class frmMain
                                     unitFlatValectorClass.K0002 = "0"
                                 End If
                             Else
-                                If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                                If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                     unitFlatValectorClass.K0002 = "255"
                                 Else
                                     unitFlatValectorClass.K0002 = "256"
@@ -384,7 +384,7 @@ Partial Public Class frmMain
                                 If AddValuesToWeldetroDataList(unitFlatValectorClass) = False Then
                                     SendMessageToPcdmisStatusBar("QI_Runtime throws error message: Improvement of the Q-DAS XML file is required, Abort of the measurement routine is suggested.")
                                     MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & gRM.GetString("sImproveWeldetroXMLFile") & vbCrLf & gRM.GetString("sSuggestAbort"), "ReadFeatureControlFrameCommand", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                    Application.Exit()
+                                    System.Windows.Forms.Application.Exit()
                                 End If
                             End If
 
@@ -422,7 +422,7 @@ Partial Public Class frmMain
                                 unitFlatFeator2Class.K0001 = FormatDoubleAsString(ConvertStringToDouble(pcdCmd.GetFieldValue(ENUM_FIELD_TYPES.iFIELD_fcCHARACTERISTIC2, 1)), intDecimalPlaces)
                                 If pcdCmd.Marked = True Then
                                     If pcdCmd.Skipped = True Then
-                                        If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                                        If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                             unitFlatFeator2Class.K0002 = "255"
                                         Else
                                             unitFlatFeator2Class.K0002 = "256"
@@ -431,7 +431,7 @@ Partial Public Class frmMain
                                         unitFlatFeator2Class.K0002 = "0"
                                     End If
                                 Else
-                                    If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                                    If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                         unitFlatFeator2Class.K0002 = "255"
                                     Else
                                         unitFlatFeator2Class.K0002 = "256"
@@ -442,7 +442,7 @@ Partial Public Class frmMain
                                     If AddValuesToWeldetroDataList(unitFlatFeator2Class) = False Then
                                         SendMessageToPcdmisStatusBar("QI_Runtime throws error message: Improvement of the Q-DAS XML file is required, Abort of the measurement routine is suggested.")
                                         MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & gRM.GetString("sImproveWeldetroXMLFile") & vbCrLf & gRM.GetString("sSuggestAbort"), "ReadFeatureControlFrameCommand", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                        Application.Exit()
+                                        System.Windows.Forms.Application.Exit()
                                     End If
 
                                 End If
@@ -477,7 +477,7 @@ Partial Public Class frmMain
                                 unitFlatDatumClass.K0001 = FormatDoubleAsString(ConvertStringToDouble(pcdCmd.GetFieldValue(ENUM_FIELD_TYPES.iFIELD_fcCHARACTERISTIC2, 2)), intDecimalPlaces) 'rev 2.06
                                 If pcdCmd.Marked = True Then
                                     If pcdCmd.Skipped = True Then
-                                        If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                                        If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                             unitFlatDatumClass.K0002 = "255"
                                         Else
                                             unitFlatDatumClass.K0002 = "256"
@@ -486,7 +486,7 @@ Partial Public Class frmMain
                                         unitFlatDatumClass.K0002 = "0"
                                     End If
                                 Else
-                                    If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                                    If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                         unitFlatDatumClass.K0002 = "255"
                                     Else
                                         unitFlatDatumClass.K0002 = "256"
@@ -496,7 +496,7 @@ Partial Public Class frmMain
                                     If AddValuesToWeldetroDataList(unitFlatDatumClass) = False Then
                                         SendMessageToPcdmisStatusBar("QI_Runtime throws error message: Improvement of the Q-DAS XML file is required, Abort of the measurement routine is suggested.")
                                         MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & gRM.GetString("sImproveWeldetroXMLFile") & vbCrLf & gRM.GetString("sSuggestAbort"), "ReadFeatureControlFrameCommand", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                        Application.Exit()
+                                        System.Windows.Forms.Application.Exit()
                                     End If
                                 End If
                             End If
@@ -544,7 +544,7 @@ Partial Public Class frmMain
                         unitFlatnessTol.K0001 = FormatDoubleAsString(ConvertStringToDouble(pcdCmd.GetFieldValue(ENUM_FIELD_TYPES.iFIELD_PROFILE_ACTTOL, 1)), intDecimalPlaces)
                         If pcdCmd.Marked = True Then
                             If pcdCmd.Skipped = True Then
-                                If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                                If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                     unitFlatnessTol.K0002 = "255"
                                 Else
                                     unitFlatnessTol.K0002 = "256"
@@ -553,7 +553,7 @@ Partial Public Class frmMain
                                 unitFlatnessTol.K0002 = "0"
                             End If
                         Else
-                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                 unitFlatnessTol.K0002 = "255"
                             Else
                                 unitFlatnessTol.K0002 = "256"
@@ -563,7 +563,7 @@ Partial Public Class frmMain
                             If AddValuesToWeldetroDataList(unitFlatnessTol) = False Then
                                 SendMessageToPcdmisStatusBar("QI_Runtime throws error message: Improvement of the Q-DAS XML file is required, Abort of the measurement routine is suggested.")
                                 MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & gRM.GetString("sImproveWeldetroXMLFile") & vbCrLf & gRM.GetString("sSuggestAbort"), "ReadFeatureControlFrameCommand", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                Application.Exit()
+                                System.Windows.Forms.Application.Exit()
                             End If
                         End If
                     End If
@@ -599,7 +599,7 @@ Partial Public Class frmMain
                             unitKeyintol.K0001 = FormatDoubleAsString(ConvertStringToDouble(pcdCmd.GetFieldValue(ENUM_FIELD_TYPES.iFIELD_fcCHARACTERISTIC, 2)), intDecimalPlaces)
                             If pcdCmd.Marked = True Then
                                 If pcdCmd.Skipped = True Then
-                                    If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                                    If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                         unitKeyintol.K0002 = "255"
                                     Else
                                         unitKeyintol.K0002 = "256"
@@ -608,7 +608,7 @@ Partial Public Class frmMain
                                     unitKeyintol.K0002 = "0"
                                 End If
                             Else
-                                If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.iAttribute255 Then
+                                If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                     unitKeyintol.K0002 = "255"
                                 Else
                                     unitKeyintol.K0002 = "256"
@@ -618,7 +618,7 @@ Partial Public Class frmMain
                                 If AddValuesToWeldetroDataList(unitKeyintol) = False Then
                                     SendMessageToPcdmisStatusBar("QI_Runtime throws error message: Improvement of the Q-DAS XML file is required, Abort of the measurement routine is suggested.")
                                     MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & gRM.GetString("sImproveWeldetroXMLFile") & vbCrLf & gRM.GetString("sSuggestAbort"), "ReadFeatureControlFrameCommand", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                    Application.Exit()
+                                    System.Windows.Forms.Application.Exit()
                                 End If
 
                             End If

@@ -101,7 +101,7 @@ Partial Public Class frmMain
         Try
 
             ' For other output options nothing is read and the counter does not advance.
-            If gPcdDimOutputOption = ENUM_DIM_OUTPUTTYPE.DIMENSION_AND_GEOMETRY Or gPcdDimOutputOption = ENUM_DIM_OUTPUTTYPE.DIMENSION_ONLY Then
+            If gPcdDimOutputOption = ENUM_DIM_OUTPUTTYPE.DIM_BOTH_TO_REPORT_AND_STATS Or gPcdDimOutputOption = ENUM_DIM_OUTPUTTYPE.DIM_STATS_WITHOUT_REPORT Then
                 ' The counter advances for every temperature command, including unmarked ones that
                 ' are not exported.
                 intDimCounter = intDimCounter + 1
@@ -177,7 +177,7 @@ Partial Public Class frmMain
                     If pcdCmd.Marked = True Then
                         'B) - A physical measured feature that PC-DMIS reports as 'Skipped' should be exported with the q-das class 2/3 value of 255 (BestFit) OR 256 (Free)
                         If pcdCmd.Skipped = True Then
-                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.BestFit Then
+                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                 .K0002 = CStr(CInt(255))
                             Else
                                 .K0002 = CStr(CInt(256))
@@ -186,7 +186,7 @@ Partial Public Class frmMain
                             .K0002 = CStr(CInt(0))
                         End If
                     Else
-                        If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.BestFit Then
+                        If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                             .K0002 = CStr(CInt(255))
                         Else
                             .K0002 = CStr(CInt(256))

@@ -167,7 +167,7 @@ Partial Public Class frmMain
                     ' other setting.
                     If pcdCmd.Marked Then
                         If pcdCmd.Skipped Then
-                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.NichtIO Then
+                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                 .K0002 = "255"
                             Else
                                 .K0002 = "256"
@@ -176,7 +176,7 @@ Partial Public Class frmMain
                             .K0002 = "0"
                         End If
                     Else
-                        If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.NichtIO Then
+                        If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                             .K0002 = "255"
                         Else
                             .K0002 = "256"
@@ -195,7 +195,7 @@ Partial Public Class frmMain
                                         gRM.GetString("sSuggestAbort"), "ReadLocationAxisCommand", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         ' This is reached after the operator has closed the message box. The
                         ' storage failure is reported on the status bar as well as in the dialog.
-                        Application.Exit()
+                        System.Windows.Forms.Application.Exit()
                     End If
                 End If
 
@@ -266,7 +266,7 @@ Partial Public Class frmMain
 
                     If pcdCmd.Marked Then
                         If pcdCmd.Skipped Then
-                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.NichtIO Then
+                            If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                                 .K0002 = "255"
                             Else
                                 .K0002 = "256"
@@ -275,7 +275,7 @@ Partial Public Class frmMain
                             .K0002 = "0"
                         End If
                     Else
-                        If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.NichtIO Then
+                        If gWeldetroDataList.InterfaceSettings.Attribute = classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
                             .K0002 = "255"
                         Else
                             .K0002 = "256"
@@ -290,7 +290,7 @@ Partial Public Class frmMain
                         MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & _
                                         gRM.GetString("sImproveWeldetroXMLFile") & " " & vbCrLf & _
                                         gRM.GetString("sSuggestAbort"), "ReadOtherLegacyDimensionCommand", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        Application.Exit()
+                        System.Windows.Forms.Application.Exit()
                     End If
                 End If
 

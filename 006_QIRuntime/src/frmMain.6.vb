@@ -79,8 +79,8 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' The comparison ignores case and uses enum member names, so "pcditem010" is accepted. An enum
-    ''' member not listed here is rejected even though it exists.
+    ''' The comparison ignores case and uses enum member names, so "pcditem010" is accepted. Every
+    ''' study type name, as the operator program passes it, is accepted too.
     ''' </summary>
     Private Function IsValidStudyMode(ByVal studyMode As String) As Boolean
         Return String.Compare(studyMode, classStudy.EnumStudyTypes.WeldetroDataFileName.ToString, True) = 0 _
@@ -100,7 +100,8 @@ Partial Public Class frmMain
              Or String.Compare(studyMode, classStudy.EnumStudyTypes.pcdItem060.ToString, True) = 0 _
              Or String.Compare(studyMode, classStudy.EnumStudyTypes.pcdItem080.ToString, True) = 0 _
              Or String.Compare(studyMode, classStudy.EnumStudyTypes.pcdItem090.ToString, True) = 0 _
-             Or String.Compare(studyMode, classStudy.EnumStudyTypes.pcdItem120.ToString, True) = 0
+             Or String.Compare(studyMode, classStudy.EnumStudyTypes.pcdItem120.ToString, True) = 0 _
+             Or [Enum].GetNames(GetType(classStudy.EnumStudyTypes)).Any(Function(name) String.Compare(studyMode, name, True) = 0)
     End Function
 
     ''' <summary>
@@ -233,11 +234,11 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function UpdatePartDataFromPCDHeader() As Boolean
         'Part name
-        If gMyKeyList.Search("K1001").WhereFrom = classKeyField.EnumWhereFromValues.PCDFILEHEADER.ToString Then
+        If gMyKeyList.Search("K1001").WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString Then
             gWeldetroDataList.PartData.K1001 = gPcdPart.SerialNumber
         End If
 
-        If gMyKeyList.Search("K1002").WhereFrom = classKeyField.EnumWhereFromValues.PCDFILEHEADER.ToString Then
+        If gMyKeyList.Search("K1002").WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString Then
             gWeldetroDataList.PartData.K1002 = gPcdPart.PartName
 
         ElseIf gMyKeyList.Search("K1002").WhereFrom = classKeyField.EnumWhereFromValues.GUID.ToString Then
@@ -260,7 +261,7 @@ Partial Public Class frmMain
         End If
 
         'Revision
-        If gMyKeyList.Search("K1004").WhereFrom = classKeyField.EnumWhereFromValues.PCDFILEHEADER.ToString Then
+        If gMyKeyList.Search("K1004").WhereFrom = classKeyField.EnumWhereFromValues.PCD_HEADER.ToString Then
             gWeldetroDataList.PartData.K1004 = gPcdPart.RevisionNumber
         End If
 
@@ -347,9 +348,9 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' Removes the last 13 characters, the length of ".WeldetroData.xml", and appends a five-digit
+    ''' Removes the last 17 characters, the length of ".WeldetroData.xml", and appends a five-digit
     ''' counter. Example: "C:\P\Part1.WeldetroData.xml" gives "C:\P\Part1_00001.WeldetroData.xml", or _00002
-    ''' if that file exists. A name shorter than 13 characters throws.
+    ''' if that file exists. A name shorter than 17 characters throws.
     ''' </summary>
     Private Function CreateNameForNewConfigFile() As String
 
@@ -359,7 +360,7 @@ Partial Public Class frmMain
         Do
             Dim counterText As String = counter.ToString("00000")
 
-            newFileName = gWeldetroDataFileName.Substring(0, gWeldetroDataFileName.Length - 13) & "_" & counterText & ".WeldetroData.xml"
+            newFileName = gWeldetroDataFileName.Substring(0, gWeldetroDataFileName.Length - 17) & "_" & counterText & ".WeldetroData.xml"
 
             If Not File.Exists(newFileName) Then
                 Exit Do
@@ -503,5 +504,129 @@ Partial Public Class frmMain
     Private Sub chkTopMost_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkTopMost.CheckedChanged
         MyFormMain.TopMost = MyFormMain.chkTopMost.Checked
     End Sub
+
+#Region "Reading the Part Program"
+
+    ''' <summary>
+    ''' Walks the commands of the part program in order and hands each one to the reader for its
+    ''' kind. A dimension start command (or a grouping start) only sets the ID, features and output
+    ''' option that the following axis commands read. Afterwards the part data is updated from the
+    ''' part program's header. An error is shown and gives False.
+    ''' </summary>
+    Private Function ReadPartProgram(ByVal pcdPart As PartProgram) As Boolean
+
+        Try
+            gPartProgFolder = Path.GetDirectoryName(pcdPart.FullName)
+            intDimCounter = 0
+            bInDimensionBlock = False
+
+            For i As Integer = 1 To pcdPart.Commands.Count
+                ReadPartProgramCommand(pcdPart.Commands.Item(i))
+            Next
+
+            UpdatePartDataFromPCDHeader()
+
+            Return True
+
+        Catch ex As Exception
+            SendMessageToPcdmisStatusBar("QI_Runtime throws error message: " & ex.Message)
+            MessageBox.Show(My.Application.Info.AssemblyName & vbNewLine & vbNewLine & ex.Message, "ReadPartProgram", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        End Try
+
+    End Function
+
+    Private Sub ReadPartProgramCommand(ByVal pcdCmd As Command)
+
+        If pcdCmd.IsDimension And pcdCmd.Type <> ENUM_COMMANDS.K_NOM_GO_NOGO Then
+            Dim pcdDim As DimensionCmd = pcdCmd.DimensionCommand
+            If pcdCmd.Type = ENUM_COMMANDS.K_DIMENSION Or pcdCmd.Type = ENUM_COMMANDS.K_DIM_AUTO_ANAL Then
+                gPcdDimId = pcdDim.ID
+                gPcdFeat1 = pcdDim.Feat1
+                gPcdFeat2 = pcdDim.Feat2
+                gPcdFeat3 = pcdDim.Feat3
+                gPcdDimUnits = pcdDim.Units
+                gPcdDimOutputOption = pcdDim.OutputMode
+            ElseIf pcdDim.IsLocationAxis Or pcdDim.IsTruePosAxis Then
+                ReadLocationAxisCommand(pcdCmd)
+            Else
+                ReadOtherLegacyDimensionCommand(pcdCmd)
+            End If
+        ElseIf pcdCmd.Type = ENUM_COMMANDS.K_FCF Then
+            ReadFeatureControlFrameCommand(pcdCmd)
+        ElseIf pcdCmd.Type = ENUM_COMMANDS.LR_INTERNAL_CMD Then
+            For i As Integer = 1 To pcdCmd.ToolkitInternalCommands.Count
+                ReadPartProgramCommand(pcdCmd.ToolkitInternalCommands.Item(i))
+            Next
+        ElseIf pcdCmd.Type = ENUM_COMMANDS.K_TRACE_FIELD Then
+            ReadTraceFieldCommand(pcdCmd)
+        ElseIf pcdCmd.Type = ENUM_COMMANDS.K_START_GMS Then
+            ' A grouping's output option is the text of its trace field; other text counts as BOTH.
+            bInDimensionBlock = True
+            gPcdDimId = pcdCmd.ID
+            gPcdFeat1 = ""
+            gPcdFeat2 = ""
+            gPcdFeat3 = ""
+            Select Case CStr(pcdCmd.GetFieldValue(ENUM_FIELD_TYPES.GEOMETRY_FIELD_PROPERTIES_FIELD, 0))
+                Case "STATS"
+                    gPcdDimOutputOption = ENUM_DIM_OUTPUTTYPE.DIM_STATS_WITHOUT_REPORT
+                Case "REPORT"
+                    gPcdDimOutputOption = ENUM_DIM_OUTPUTTYPE.DIM_REPORT_WITHOUT_STATS
+                Case "NONE"
+                    gPcdDimOutputOption = ENUM_DIM_OUTPUTTYPE.DIM_NO_OUTPUT
+                Case Else
+                    gPcdDimOutputOption = ENUM_DIM_OUTPUTTYPE.DIM_BOTH_TO_REPORT_AND_STATS
+            End Select
+        ElseIf pcdCmd.Type = ENUM_COMMANDS.K_END_GMS Then
+            bInDimensionBlock = False
+            gPcdDimId = ""
+            gPcdDimOutputOption = ENUM_DIM_OUTPUTTYPE.DIM_BOTH_TO_REPORT_AND_STATS
+        ElseIf bInDimensionBlock And (pcdCmd.Type = OBTYPE.DMT_COMMAND_TEMPERATURE_X Or pcdCmd.Type = OBTYPE.DMT_COMMAND_TEMPERATURE_Y _
+                Or pcdCmd.Type = OBTYPE.DMT_COMMAND_TEMPERATURE_Z Or pcdCmd.Type = OBTYPE.DMT_COMMAND_TEMPERATURE_M) Then
+            ReadTemperatureAxisCommand(pcdCmd)
+        End If
+
+    End Sub
+
+#End Region
+
+#Region "End of Execution"
+
+    ''' <summary>
+    ''' Raised by the host when a run of the part program ends. Only the flags are set here; the
+    ''' export runs on the next tick of TimerExecutionEnd. TerminationType 1 is a completed run.
+    ''' </summary>
+    Private Sub PcdAppEvents_OnEndExecution(ByVal PartProg As PartProgram, ByVal TerminationType As Integer) Handles PcdAppEvents.OnEndExecution
+        bSuccessfulExecution = (TerminationType = 1)
+        bExecutionIsCompleted = True
+        strMessage = gRM.GetString("sCreatingWeldetroFile")
+    End Sub
+
+    ''' <summary>
+    ''' After the run has ended, reads the part program, writes the files and exits, as /once does.
+    ''' </summary>
+    Private Sub TimerExecutionEnd_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerExecutionEnd.Tick
+        If Not bExecutionIsCompleted Or gPcdApp Is Nothing Or gPcdPart Is Nothing Then
+            Exit Sub
+        End If
+
+        TimerExecutionEnd.Enabled = False
+        If ReadPartProgram(gPcdPart) AndAlso GenerateWeldetroAsciiFile(bSuccessfulExecution) Then
+            NotifyIcon1.Visible = False
+        End If
+        System.Windows.Forms.Application.Exit()
+    End Sub
+
+    ''' <summary>
+    ''' Shows a message left in strMessage once.
+    ''' </summary>
+    Private Sub TimerUpdateMessage_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerUpdateMessage.Tick
+        If strMessage <> "" Then
+            lblMessage.Text = strMessage
+            strMessage = ""
+        End If
+    End Sub
+
+#End Region
 
 End Class

@@ -308,7 +308,7 @@ Partial Public Class frmMain
         ' visible entry point.
         Me.WindowState = FormWindowState.Minimized
         Me.ShowInTaskbar = False
-        sStartupPath = Application.StartupPath
+        sStartupPath = System.Windows.Forms.Application.StartupPath
         logWriter = Nothing
         intDimensionType = -1
 
@@ -317,14 +317,16 @@ Partial Public Class frmMain
         End If
 
         If Not VerifyCommandArguments() Then
-            Application.Exit()
+            System.Windows.Forms.Application.Exit()
+            Exit Sub
         End If
 
         If Not SaveCommandArguments() Then
             MessageBox.Show(My.Application.Info.AssemblyName + vbCrLf + vbCrLf + gRM.GetString("sBadCommandArguments"), "frmMain_Load", _
             MessageBoxButtons.OK, MessageBoxIcon.Error)
 
-            Application.Exit()
+            System.Windows.Forms.Application.Exit()
+            Exit Sub
         End If
 
         If gCmdLineArgs(0) <> "" Then
@@ -399,7 +401,7 @@ Partial Public Class frmMain
               gCmdLineArgs(3).ToLower = "/offline")) Then
 
             GenerateWeldetroAsciiFileOffline()
-            Application.Exit()
+            System.Windows.Forms.Application.Exit()
         End If
 
         InitializeUiFont()

@@ -6,9 +6,11 @@ Friend Module modPcdFunction
 
     Private Const ClaNa As String = "WilcoxAssociatesIncPC-DMISWndClass"
 
-    Private Declare Auto Function FindWindow Lib "user32" ( _
+    <System.Runtime.InteropServices.DllImport("user32", CharSet:=System.Runtime.InteropServices.CharSet.Auto)> _
+    Private Function FindWindow( _
     ByVal lpClassName As String, _
     ByVal lpWindowName As String) As IntPtr
+    End Function
 
     ''' <summary>
     ''' Needs a running PC-DMIS window and an active part program that has commands. Any failure

@@ -117,14 +117,14 @@ Module modWeldetroExport
             If CreateDFD(isSuccessful, encoding) Then
                 'last step to append dfx after dfd before the first string "*G0   "
                 If CreateDFX(isSuccessful, encoding) Then
-                    If studyType = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.GENERAL.ToString Then
+                    If studyType = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.StandardProduction.ToString Then
                         'delete the original dfd file
                         System.IO.File.Delete(myNewWeldetroDataFileName)
                     End If
                     ' For a .dfq result the intermediate .dfd and ".dfx.tmp" are deleted after the
                     ' merge. For a .dfx result only ".dfx.tmp" is deleted, and the .dfd file stays
                     ' next to the .dfx.
-                    If MyWeldetroDataList.InterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFQFile Then
+                    If MyWeldetroDataList.InterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFQ Then
                         If CreateDFQ(isSuccessful, encoding) Then
                             ' The deleted name must follow the same isSuccessful rule that
                             ' CreateDFD used when it wrote the file.
@@ -228,11 +228,11 @@ Module modWeldetroExport
                         ' MyWeldetroDataList through WriteKeyPartData.
                         If CreateDFD(currentFileNumber, MyWeldetroDataList.PartData, dataListToBeExported, MyWeldetroDataList.KeyFieldSettings, isSuccessful, encoding) Then
                             If CreateDFX(currentFileNumber, dataListToBeExported, MyWeldetroDataList.KeyFieldSettings, isSuccessful, encoding) Then
-                                If studyType = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.GENERAL.ToString Then
+                                If studyType = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.StandardProduction.ToString Then
                                     'delete the original dfd file
                                     System.IO.File.Delete(myNewWeldetroDataFileName)
                                 End If
-                                If MyWeldetroDataList.InterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFQFile Then
+                                If MyWeldetroDataList.InterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFQ Then
                                     ' The file number is part of every name, and the delete calls
                                     ' below build the same names.
                                     If CreateDFQ(currentFileNumber, isSuccessful, encoding) Then
@@ -272,11 +272,11 @@ Module modWeldetroExport
                 If CreateDFD(isSuccessful, encoding) Then
                     'last step to append dfx after dfd before the first string "*G0   "
                     If CreateDFX(isSuccessful, encoding) Then
-                        If studyType = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.GENERAL.ToString Then
+                        If studyType = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.StandardProduction.ToString Then
                             'delete the original dfd file
                             System.IO.File.Delete(myNewWeldetroDataFileName)
                         End If
-                        If MyWeldetroDataList.InterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFQFile Then
+                        If MyWeldetroDataList.InterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFQ Then
                             If CreateDFQ(isSuccessful, encoding) Then
                                 If Not isSuccessful Then
                                     'delete the dfd file
@@ -376,17 +376,17 @@ Module modWeldetroExport
         Dim sRetVal As String = String.Empty
 
         Select Case enumFileNameSegment
-            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Date
+            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Date_
                 ' Hyphens stand in for the usual separators because a name segment cannot contain
                 ' path characters. "yyyy-MM-dd" gives a fixed ten-character segment.
                 sRetVal = Now.Date.ToString("yyyy-MM-dd")
-            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.PartNumber
+            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.PartName
                 sRetVal = gPcdPart.PartName
-            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.RevisionLevel
+            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.RevisionNumber
                 sRetVal = gPcdPart.RevisionNumber
             Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.SerialNumber
                 sRetVal = gPcdPart.SerialNumber
-            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Time
+            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFileName.Time_
                 ' Hyphens replace colons, which Windows does not allow in file names. The result
                 ' is a fixed eight-character segment.
                 sRetVal = Now.ToString("HH-mm-ss")
@@ -409,17 +409,17 @@ Module modWeldetroExport
         Dim sRetVal As String
 
         Select Case enumFileNameSeparator
-            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.SingleMinus
+            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.OneHyphen
                 sRetVal = "-"
-            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.DoubleMinus
+            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.TwoHyphens
                 sRetVal = "--"
-            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.TripleMinus
+            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.ThreeHyphens
                 sRetVal = "---"
-            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.SingleUnderscore
+            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.OneUnderline
                 sRetVal = "_"
-            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.DoubleUnderscore
+            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.TwoUnderlines
                 sRetVal = "__"
-            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.TripleUnderscore
+            Case PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumSeparator.ThreeUnderlines
                 sRetVal = "___"
             ' An unknown separator gives the empty string, so the segments are joined with nothing
             ' between them.
@@ -466,7 +466,7 @@ Module modWeldetroExport
                     ' and only if that directory exists.
                     If MyWeldetroDataList.InterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.DefaultFolder Then
                         weldetroAsciiFileFolder = MyWeldetroDataList.InterfaceSettings.DefaultFolder
-                    ElseIf MyWeldetroDataList.InterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.PartProgramLocation Then
+                    ElseIf MyWeldetroDataList.InterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.PartProgramFolder Then
                         'gets the directory in which the part program is located
                         If System.IO.Directory.Exists(gPartProgFolder) Then
                             weldetroAsciiFileFolder = gPartProgFolder
@@ -496,7 +496,7 @@ Module modWeldetroExport
             End If
 
             'For a general study the name is built from the interface settings
-            If gCmdLineArgs(1) = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.GENERAL.ToString Then
+            If gCmdLineArgs(1) = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.StandardProduction.ToString Then
                 ' The three name rules are tested in order: interface segments, then the trace
                 ' field name, then the timestamp rule. The first one set wins. The timestamp rule
                 ' appends "_" and ten digits (month, day, hour, minute, second) to the trace name.
@@ -567,10 +567,10 @@ Module modWeldetroExport
                             strEnds = ".dfq"
                             ' The existence test uses the extension of the final output type.
                             ' Files with other extensions do not block a counter value.
-                            If (MyWeldetroDataList.InterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFQFile) Then
+                            If (MyWeldetroDataList.InterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFQ) Then
                                 strEnds = ".dfq"
                             Else
-                                If (MyWeldetroDataList.InterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFXFile) Then
+                                If (MyWeldetroDataList.InterfaceSettings.WeldetroFileType = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumWeldetroFileType.DFD_DFX) Then
                                     strEnds = ".dfx"
                                 End If
                             End If
@@ -602,17 +602,17 @@ Module modWeldetroExport
                 ' above reads the study type from the second.
                 partFileInfo = New System.IO.FileInfo(gCmdLineArgs(0))
                 ' Outside a general study the name is the part file named in the first
-                ' command-line argument, minus its last 13 characters, placed in the chosen
-                ' folder. A file name shorter than 13 characters makes Substring throw; the Catch
-                ' below then reports it and returns an empty string.
-                sRetVal = weldetroAsciiFileFolder & "\" & partFileInfo.Name.Substring(0, partFileInfo.Name.Length - 13)
+                ' command-line argument, minus its last 17 characters, placed in the chosen
+                ' folder. A file name shorter than 17 characters makes Substring throw; the Catch
+                ' below then reports it and returns Nothing.
+                sRetVal = weldetroAsciiFileFolder & "\" & partFileInfo.Name.Substring(0, partFileInfo.Name.Length - 17)
             End If
 
             Return sRetVal
 
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & ex.Message, "CreateFileName", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
-            Return ""
+            Return Nothing
         End Try
 
     End Function
@@ -2246,7 +2246,7 @@ Module modWeldetroExport
                 sRetVal = ""
             Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.EI
                 sRetVal = ""
-            Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.GENERAL
+            Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.StandardProduction
                 sRetVal = "" 'no prefix
             Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.RI
                 sRetVal = ""
@@ -2437,7 +2437,7 @@ Module modWeldetroExport
             ' Overlong text is still accepted. The status bar message is the only sign that the
             ' limit was passed.
             If (value.Length > maxLength) Then
-                gPcdApp.StatusBar = gRM.GetString("sWeldetroValOverMaxLength")
+                gPcdApp.StatusBar = String.Format(gRM.GetString("sWeldetroValOverMaxLength"), maxLength)
                 value = value.Substring(0, maxLength)
             End If
 

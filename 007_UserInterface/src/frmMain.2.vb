@@ -97,9 +97,9 @@ Partial Public Class frmMain
                 Dim myFolder As String
 
                 'determine folder location from settings file
-                If xmlIntfce.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.UserSetting Then
+                If xmlIntfce.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.DefaultFolder Then
                     ' The tree is created only when Settings.XML exists and FolderSetting is
-                    ' UserSetting. CreateDirectory leaves existing folders alone, so repeating
+                    ' DefaultFolder. CreateDirectory leaves existing folders alone, so repeating
                     ' this on every load is harmless. An empty DefaultFolder makes CreateDirectory
                     ' throw. The outer handler then skips the rest of the load, including
                     ' InitializeMainPanels and the title update.
@@ -177,7 +177,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Public Sub PcdEvents_OnObjectExecuted(ByVal PartProg As PCDLRN.PartProgram, ByVal Cmmd As PCDLRN.Command)
+    Public Sub PcdEvents_OnObjectExecuted(ByVal PartProg As PCDLRN.PartProgram, ByVal Cmmd As PCDLRN.Command) Handles PcdEvents.OnObjectExecuted
         Dim myProgress As Integer
 
         'PCD part events are generated for every PartProgram object in PCDMIS, not just those in the interface.
@@ -202,7 +202,7 @@ Partial Public Class frmMain
     ''' 1 = Execution aborted
     ''' 2 = Execution stopped 
     ''' </param>
-    Private Sub PcdEvents_OnEndExecution(ByVal PartProg As PCDLRN.PartProgram, ByVal TerminationType As Integer)
+    Private Sub PcdEvents_OnEndExecution(ByVal PartProg As PCDLRN.PartProgram, ByVal TerminationType As Integer) Handles PcdEvents.OnEndExecution
         'PCD part events are generated for every PartProgram object in PCDMIS, not just those in the interface.
         'To account for this, we first confirm that the part program that generated the event is the active part in the interface.
         If PartProg.FullName <> gstrActivePPName Then Exit Sub
@@ -223,7 +223,7 @@ Partial Public Class frmMain
     ''' </summary>
     ''' <param name="Msg">Status message sent by PC-DMIS.</param>
     ''' <remarks></remarks>
-    Private Sub PcdEvents_OnUpdateStatusMessage(ByVal Msg As String)
+    Private Sub PcdEvents_OnUpdateStatusMessage(ByVal Msg As String) Handles PcdEvents.OnUpdateStatusMessage
         Dim i As Integer = 1
         lblPcdStatus.Text = Msg
         lblPcdStatus.Refresh()
@@ -283,7 +283,7 @@ Partial Public Class frmMain
     ''' </summary>
     ''' <param name="ErrorMsg">Parameter returned by dialog box that displays the error message.</param>
     ''' <remarks></remarks>
-    Private Sub PcdPartEvents_OnExecuteDialogErrorMsg(ByVal ErrorMsg As String)
+    Private Sub PcdPartEvents_OnExecuteDialogErrorMsg(ByVal ErrorMsg As String) Handles PcdPartEvents.OnExecuteDialogErrorMsg
         ' Pause/Continue is relabelled so the operator's next click resumes the stopped execution.
         lblErrorMsg.Text = ErrorMsg
         lblErrorMsg.Refresh()
@@ -311,29 +311,29 @@ Partial Public Class frmMain
         Dim OperMessage As String = ""
         Dim PartMessage As String = ""
 
-        ' Neither NoStudy nor NOREFMEAS has a case below, so the values set here are kept. The UD
+        ' Neither StandardProduction nor NOREFMEAS has a case below, so the values set here are kept. The UD
         ' series cases and any unlisted type leave both messages empty, which clears the labels.
-        If studyType = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.NoStudy Or studyType = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.NOREFMEAS Then
+        If studyType = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.StandardProduction Or studyType = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.NOREFMEAS Then
             OperMessage = gRM.GetString("sLoadPPPressStart")
             PartMessage = String.Empty
         End If
 
         Select Case studyType
-            Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.REFMEAS
+            Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.Type1
                 OperMessage = gRM.GetString("sLoadPPPressStart")
                 ' Each resource string needs placeholders matching this argument order. A
                 ' placeholder index beyond the supplied arguments throws FormatException.
                 PartMessage = String.Format(gRM.GetString("sCurrentMeasReference"), gExecutedRefMeas, gTotalRefMeas)
 
-            Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.VARSGRR
+            Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.Type2
                 OperMessage = String.Format(gRM.GetString("sOperLoadPartTrial"), gExecutedOperators, gExecutedParts, gExecutedTrials)
                 PartMessage = String.Format(gRM.GetString("sCurrentMeasOperPartTrial"), gExecutedOperators, gTotalOperators, gExecutedParts, gTotalParts, gExecutedTrials, gTotalTrials)
 
-            Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.NOPERVARSGRR
+            Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.Type3
                 OperMessage = String.Format(gRM.GetString("sLoadPartTrial"), gExecutedParts, gExecutedTrials)
                 PartMessage = String.Format(gRM.GetString("sCurrentMeasTrialPart"), gExecutedTrials, gTotalTrials, gExecutedParts, gTotalParts)
 
-            Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.ATTRGRR2, PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.CGRR
+            Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.AttributeStudy, PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.CGRR
                 OperMessage = String.Format(gRM.GetString("sLoadPart"), gExecutedParts)
                 PartMessage = String.Format(gRM.GetString("sCurrentMeasPart"), gExecutedParts, gTotalParts)
 

@@ -27,26 +27,26 @@ Partial Public Class frmMain
             btnPause_Continue.Enabled = False
             btnAbort.Enabled = False
 
-            ' The interrupt button is shown for every study type except NoStudy and
-            ' PartProgramOnly. It is hidden again below if this run finishes the study.
-            If gEnumActiveStudyType <> STUDY.EnumStudyTypes.NoStudy And _
-               gEnumActiveStudyType <> STUDY.EnumStudyTypes.PartProgramOnly Then
+            ' The interrupt button is shown for every study type except StandardProduction and
+            ' SpecialCheck. It is hidden again below if this run finishes the study.
+            If gEnumActiveStudyType <> STUDY.EnumStudyTypes.StandardProduction And _
+               gEnumActiveStudyType <> STUDY.EnumStudyTypes.SpecialCheck Then
                 btnInterruptStudy.Visible = True
             End If
 
-            'Evaluation of WELDETRO commands in dgvStatusLastPart (not for NoStudy and PartProgramOnly)
+            'Evaluation of WELDETRO commands in dgvStatusLastPart (not for StandardProduction and SpecialCheck)
             Call EvaluateCommands()
 
             'Update entries in open studies 
             If TerminationType = 1 And _
-               gEnumActiveStudyType <> STUDY.EnumStudyTypes.NoStudy And _
-               gEnumActiveStudyType <> STUDY.EnumStudyTypes.PartProgramOnly Then
+               gEnumActiveStudyType <> STUDY.EnumStudyTypes.StandardProduction And _
+               gEnumActiveStudyType <> STUDY.EnumStudyTypes.SpecialCheck Then
 
                 ActiveStudy = gMyStudiesList.SearchItem(gstrActiveStudyName)
 
                 Select Case gEnumActiveStudyType
 
-                    Case STUDY.EnumStudyTypes.ReferenceMeasurement
+                    Case STUDY.EnumStudyTypes.Type1
 
                         'Aktuelle ausgeführte Referenzmessungen
                         With ActiveStudy
@@ -86,8 +86,8 @@ Partial Public Class frmMain
                             lblMode.Refresh()
 
                             'Reset study mode
-                            gEnumActiveStudyType = STUDY.EnumStudyTypes.NoStudy
-                            ' The type is set to NoStudy first so the menus update for production
+                            gEnumActiveStudyType = STUDY.EnumStudyTypes.StandardProduction
+                            ' The type is set to StandardProduction first so the menus update for production
                             ' mode. dgvKeySettings is emptied, so after a study ends the K0006
                             ' loop below finds no row to reset.
                             Call UpdateStudyMenuStatus(gEnumActiveStudyType)
@@ -117,7 +117,7 @@ Partial Public Class frmMain
 
                         End If
 
-                    Case STUDY.EnumStudyTypes.Trial
+                    Case STUDY.EnumStudyTypes.Type2
 
                         With ActiveStudy
                             ' This is overwritten with gExecutedParts when this run ends the
@@ -157,7 +157,7 @@ Partial Public Class frmMain
                             lblMode.Refresh()
 
                             'Reset study mode
-                            gEnumActiveStudyType = STUDY.EnumStudyTypes.NoStudy
+                            gEnumActiveStudyType = STUDY.EnumStudyTypes.StandardProduction
                             Call UpdateStudyMenuStatus(gEnumActiveStudyType)
                             dgvKeySettings.Rows.Clear()
 
@@ -246,7 +246,7 @@ Partial Public Class frmMain
                             lblMode.Refresh()
 
                             'Reset study mode
-                            gEnumActiveStudyType = STUDY.EnumStudyTypes.NoStudy
+                            gEnumActiveStudyType = STUDY.EnumStudyTypes.StandardProduction
                             Call UpdateStudyMenuStatus(gEnumActiveStudyType)
                             dgvKeySettings.Rows.Clear()
 
@@ -320,7 +320,7 @@ Partial Public Class frmMain
                             lblMode.Refresh()
 
                             'Reset study mode
-                            gEnumActiveStudyType = STUDY.EnumStudyTypes.NoStudy
+                            gEnumActiveStudyType = STUDY.EnumStudyTypes.StandardProduction
                             Call UpdateStudyMenuStatus(gEnumActiveStudyType)
                             dgvKeySettings.Rows.Clear()
 
@@ -369,7 +369,7 @@ Partial Public Class frmMain
                 'Serialize OpenStudies.xml after each measurement run, to avoid loosing all data in case of an application crash
                 Call gMyStudiesList.XMLSerializeStudies(FileManager.GetSystemVisibleDataPath & "\OpenStudies.xml")
 
-            ElseIf TerminationType = 1 And gEnumActiveStudyType = STUDY.EnumStudyTypes.NoStudy Then
+            ElseIf TerminationType = 1 And gEnumActiveStudyType = STUDY.EnumStudyTypes.StandardProduction Then
                 lblOperatorMessage.Text = gRM.GetString("sLoadNewPart")
                 lblOperatorMessage.Refresh()
 

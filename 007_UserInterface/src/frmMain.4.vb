@@ -31,7 +31,7 @@ Partial Public Class frmMain
 
         For Each singleKeyInfo As classKeyField In gMyKeySettings
             ' Only active keys whose values come from outside the measurement data get a row.
-            If singleKeyInfo.WhereFrom = classKeyField.EnumWhereFromValues.OutsideWELDETRO.ToString And singleKeyInfo.Status = True Then
+            If singleKeyInfo.WhereFrom = classKeyField.EnumWhereFromValues.UI_1.ToString And singleKeyInfo.Status = True Then
 
                 ' Cells are added in column order: 0 key, 1 field name, 2 value, 3 mandatory, 4
                 ' catalog. Other handlers address cells by these indexes.
@@ -52,8 +52,8 @@ Partial Public Class frmMain
                 If singleKeyInfo.PredefinedValue = True Then
                     newComboCell = New DataGridViewComboBoxCell
                     newComboCell.Value = ""
-                    ' Reads "<Key>.en-US.xml" from the predefined value folder.
-                    MyCollectionDefinedContent = CollectionDefinedFieldContents.XmlDeserializeDefinedFieldContents(gsPredefinedValuePath & "\" & singleKeyInfo.Key & ".en-US.xml")
+                    ' Reads "<Key>.<gsLanguage>.xml" from the predefined value folder, the file the configurator writes.
+                    MyCollectionDefinedContent = CollectionDefinedFieldContents.XmlDeserializeDefinedFieldContents(gsPredefinedValuePath & "\" & singleKeyInfo.Key & "." & gsLanguage & ".xml")
                     iCounter = 0
 
                     'For the width
@@ -172,10 +172,10 @@ Partial Public Class frmMain
 
         'Set operator message
         For Each singleKeyInfo In gMyKeySettings
-            If singleKeyInfo.WhereFrom = classKeyField.EnumWhereFromValues.OutsideWELDETRO.ToString And singleKeyInfo.Status = True And singleKeyInfo.Mandatory = True Then
+            If singleKeyInfo.WhereFrom = classKeyField.EnumWhereFromValues.UI_1.ToString And singleKeyInfo.Status = True And singleKeyInfo.Mandatory = True Then
 
                 For Each RowKeySettings In dgvKeySettings.Rows
-                    If RowKeySettings.Cells(0).FormattedValue.ToString = singleKeyInfo.Key AndAlso RowKeySettings.Cells(1).FormattedValue.ToString.Trim = "" Then
+                    If RowKeySettings.Cells(0).FormattedValue.ToString = singleKeyInfo.Key AndAlso RowKeySettings.Cells(2).FormattedValue.ToString.Trim = "" Then
                         lblOperatorMessage.Text = gRM.GetString("sSetupAllMandatoryPartInfo")
                         lblOperatorMessage.BackColor = Color.Red
                         ' Dunn sits at the end of the outer loop body, so this GoTo only stops
@@ -236,6 +236,8 @@ Dunn:
                         gCatalogRow = e.RowIndex
                         gCatalogFormWasOpendFromForm = "Main"
                         frmCatalogValueSelection.ShowDialog()
+                        ' A closed modal dialog is kept; each selection starts from a new one.
+                        frmCatalogValueSelection.Dispose()
                 End Select
 
             End If

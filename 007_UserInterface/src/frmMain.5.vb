@@ -157,51 +157,51 @@ Partial Public Class frmMain
                             ' appends a study-type subfolder; types not listed keep DefaultFolder
                             ' unchanged. ScheduleFolder, or any other setting, passes an empty
                             ' path.
-                            If gMyInterfaceSettings.FolderSetting = classWeldetroInterfaceSettings.EnumFolder.Default Then
+                            If gMyInterfaceSettings.FolderSetting = classWeldetroInterfaceSettings.EnumFolder.DefaultFolder Then
                                 sStudyTypePath = gMyInterfaceSettings.DefaultFolder
                                 'select the sub-path depending of study type
                                 Select Case gEnumActiveStudyType
-                                    Case classStudy.EnumStudyTypes.EMS_Type_1
+                                    Case classStudy.EnumStudyTypes.Type1
                                         sStudyTypePath &= "\EMS\Type_1"
-                                    Case classStudy.EnumStudyTypes.EMS_Type_2
+                                    Case classStudy.EnumStudyTypes.Type2
                                         sStudyTypePath &= "\EMS\Type_2"
-                                    Case classStudy.EnumStudyTypes.EMS_Type_3
+                                    Case classStudy.EnumStudyTypes.Type3
                                         sStudyTypePath &= "\EMS\Type_3"
-                                    Case classStudy.EnumStudyTypes.GM_EMS_Type_1
+                                    Case classStudy.EnumStudyTypes.GM1
                                         ' This folder name ends in Type_1A, unlike the enum name.
                                         sStudyTypePath &= "\EMS\GM_Type_1A"
-                                    Case classStudy.EnumStudyTypes.GM_EMS_Type_2
+                                    Case classStudy.EnumStudyTypes.GM2
                                         sStudyTypePath &= "\EMS\GM_Type_2"
-                                    Case classStudy.EnumStudyTypes.GM_EMS_Type_3
+                                    Case classStudy.EnumStudyTypes.GM3
                                         sStudyTypePath &= "\EMS\GM_Type_3"
-                                    Case classStudy.EnumStudyTypes.MRO_1_Piece
+                                    Case classStudy.EnumStudyTypes.PreRunTest1Part
                                         sStudyTypePath &= "\MRO\1_Piece"
-                                    Case classStudy.EnumStudyTypes.MRO_5_Piece
+                                    Case classStudy.EnumStudyTypes.PreRunTest5Parts
                                         sStudyTypePath &= "\MRO\5_Piece"
-                                    Case classStudy.EnumStudyTypes.MRO_Cold_Start
+                                    Case classStudy.EnumStudyTypes.ColdStartTest
                                         sStudyTypePath &= "\MRO\Cold_Start"
-                                    Case classStudy.EnumStudyTypes.MRO_Proc_Cap
+                                    Case classStudy.EnumStudyTypes.ProcessCapability
                                         sStudyTypePath &= "\MRO\Proc_Cap"
-                                    Case classStudy.EnumStudyTypes.MRO_Tool_Change
+                                    Case classStudy.EnumStudyTypes.ToolChange
                                         sStudyTypePath &= "\MRO\Tool_Change"
-                                    Case classStudy.EnumStudyTypes.Std_Prod
+                                    Case classStudy.EnumStudyTypes.StandardProduction
                                         sStudyTypePath &= "\Std_Prod"
-                                    Case classStudy.EnumStudyTypes.Special_Studies
+                                    Case classStudy.EnumStudyTypes.SpecialStudy
                                         sStudyTypePath &= "\Special_Studies"
-                                    Case classStudy.EnumStudyTypes.Special_Check
+                                    Case classStudy.EnumStudyTypes.SpecialCheck
                                         sStudyTypePath &= "\Special_Check"
                                 End Select
-                            ElseIf gMyInterfaceSettings.FolderSetting = classWeldetroInterfaceSettings.EnumFolder.LastPartProgram Then
+                            ElseIf gMyInterfaceSettings.FolderSetting = classWeldetroInterfaceSettings.EnumFolder.PartProgramFolder Then
                                 Dim myPartProgramFile As New FileInfo(PcdPart.FullName)
                                 sStudyTypePath = myPartProgramFile.DirectoryName
                             ElseIf gMyInterfaceSettings.FolderSetting = classWeldetroInterfaceSettings.EnumFolder.ScheduleFolder Then
                                 sStudyTypePath = ""
                             End If
 
-                            gProcRunTime.StartInfo.FileName = My.Application.Info.DirectoryPath & "\QI_Runtime.exe"
+                            gProcRunTime.StartInfo.FileName = Path.Combine(My.Application.Info.DirectoryPath, "QI_Runtime.exe")
                             ' QI_Runtime gets the WeldetroData file, the study type name and the study
                             ' folder, in that order.
-                            gProcRunTime.StartInfo.Arguments = """" & gstrActiveWeldetroDataFileName & """ """ & gEnumActiveStudyType.ToString & """ """ & sStudyTypePath
+                            gProcRunTime.StartInfo.Arguments = """" & gstrActiveWeldetroDataFileName & """ """ & gEnumActiveStudyType.ToString & """ """ & sStudyTypePath & """"
 
                             gProcRunTime.Start()
 
@@ -292,8 +292,8 @@ Partial Public Class frmMain
             btnAbort.Enabled = False
             btnPause_Continue.Enabled = False
             btnStart.Enabled = True
-            ' Only study types other than Std_Prod and Special_Check can be interrupted.
-            If (gEnumActiveStudyType <> classStudy.EnumStudyTypes.Std_Prod) And (gEnumActiveStudyType <> classStudy.EnumStudyTypes.Special_Check) Then
+            ' Only study types other than StandardProduction and SpecialCheck can be interrupted.
+            If (gEnumActiveStudyType <> classStudy.EnumStudyTypes.StandardProduction) And (gEnumActiveStudyType <> classStudy.EnumStudyTypes.SpecialCheck) Then
                 btnInterruptStudy.Visible = True
             End If
             ProgressBar.Visible = False
@@ -339,8 +339,8 @@ Partial Public Class frmMain
 
     Private Sub btnInterruptStudy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInterruptStudy.Click
         Try
-            ' The study mode is switched to Std_Prod before the program in memory is closed.
-            UpdateStudyModePanels(classStudy.EnumStudyTypes.Std_Prod)
+            ' The study mode is switched to StandardProduction before the program in memory is closed.
+            UpdateStudyModePanels(classStudy.EnumStudyTypes.StandardProduction)
 
             'close the currently program in memory
             If Not PcdPart Is Nothing Then

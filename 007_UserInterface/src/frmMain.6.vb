@@ -31,6 +31,13 @@ Partial Public Class frmMain
       gMyStudiesList = SynchronizeOpenStudyXmlFileWithStudiesData()
 
       If frmSelectPartProgram.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        ' Do not close the window as long as there are mandatory fields 
+        ' Check data grid for invalid values
+        If frmSelectPartProgram.CheckForErrorsInDataGrid() = True Then
+          MessageBox.Show(gRM.GetString("sSetAllMandatoryValues"), "buttonOK_Click", MessageBoxButtons.OK, MessageBoxIcon.Information)
+          Exit Sub
+        End If
+
         gEnumActiveStudyType = frmSelectPartProgram.ActiveStudyType
 
         ' Types 0 and 1 do not use the studies list. The routine is copied into a fresh working
@@ -177,13 +184,6 @@ Partial Public Class frmMain
           Exit Sub
         End If
 
-        ' Do not close the window as long as there are mandatory fields 
-        ' Check data grid for invalid values
-        If frmSelectPartProgram.CheckForErrorsInDataGrid() = True Then
-          MessageBox.Show(gRM.GetString("sSetAllMandatoryValues"), "buttonOK_Click", MessageBoxButtons.OK, MessageBoxIcon.Information)
-          Exit Sub
-        End If
-
         '######### Neues Study wird geöffnet #########
 
         'Set MainForm 
@@ -254,11 +254,11 @@ Partial Public Class frmMain
             currentStudy = gMyStudiesList.SearchItem(gstrActiveStudyName)
 
             Select Case gEnumActiveStudyType
-              Case classStudy.EnumStudyTypes.ReferenceMeasurement
+              Case classStudy.EnumStudyTypes.Type1
                 ' CInt throws on an empty or non-numeric key value. The catch below then shows a
                 ' message and exits before OpenStudies.xml is saved.
                 currentStudy.TotalRefMeas = CInt(gMyCharacteristicsDataSettings.Item(0).K2222)
-              Case classStudy.EnumStudyTypes.GageRR
+              Case classStudy.EnumStudyTypes.Type2
                 currentStudy.TotalParts = CInt(gMyCharacteristicsDataSettings.Item(0).K2205)
                 ' A part count of 0 is stored as 1.
                 If currentStudy.TotalParts = 0 Then
@@ -273,7 +273,7 @@ Partial Public Class frmMain
                 currentStudy.TotalParts = 1
               Case classStudy.EnumStudyTypes.GehaltsreiheGUM
                 currentStudy.TotalParts = 5
-              Case classStudy.EnumStudyTypes.MeasurementSystemType1, classStudy.EnumStudyTypes.MeasurementSystemType3, classStudy.EnumStudyTypes.VDA5_Stability, classStudy.EnumStudyTypes.VDA5_Resolution
+              Case classStudy.EnumStudyTypes.Type1, classStudy.EnumStudyTypes.Type3, classStudy.EnumStudyTypes.VDA5_Stability, classStudy.EnumStudyTypes.VDA5_Resolution
                 currentStudy.TotalParts = 1
             End Select
 
@@ -292,7 +292,7 @@ Partial Public Class frmMain
           'Nothing changed 
         Else
           Select Case gEnumActiveStudyType
-            Case classStudy.EnumStudyTypes.ReferenceMeasurement, classStudy.EnumStudyTypes.GageRR, classStudy.EnumStudyTypes.Linearity, classStudy.EnumStudyTypes.ProcessCapability, classStudy.EnumStudyTypes.HoleDiameterGauge, classStudy.EnumStudyTypes.Gehaltsreihe, classStudy.EnumStudyTypes.GehaltsreihenGUM, classStudy.EnumStudyTypes.VDA5_OnePartRepeatability, classStudy.EnumStudyTypes.VDA5_Type1, classStudy.EnumStudyTypes.VDA5_Linearity
+            Case classStudy.EnumStudyTypes.Type1, classStudy.EnumStudyTypes.Type2, classStudy.EnumStudyTypes.Linearity, classStudy.EnumStudyTypes.ProcessCapability, classStudy.EnumStudyTypes.HoleDiameterGauge, classStudy.EnumStudyTypes.Gehaltsreihe, classStudy.EnumStudyTypes.GehaltsreiheGUM, classStudy.EnumStudyTypes.VDA5_OnePartRepeatability, classStudy.EnumStudyTypes.VDA5_Type1, classStudy.EnumStudyTypes.VDA5_Linearity
               ' An empty key field counts as 1. A non-numeric value throws to the outer handler.
               ' GehaltsreihenGUM here and GehaltsreiheGUM below are separate enum members.
               If gMyWeldetroData.CharacteristicsData(0).K2205 <> "" Then gTotalParts = CInt(gMyWeldetroData.CharacteristicsData(0).K2205) Else gTotalParts = 1
@@ -345,7 +345,7 @@ Partial Public Class frmMain
 
     Select Case studyType
 
-      Case classStudy.EnumStudyTypes.ReferenceMeasurement
+      Case classStudy.EnumStudyTypes.Type1
 
         ' The comparison uses the value left from the previous call. The new value is the stored
         ' position plus one, capped at the total.
@@ -355,7 +355,7 @@ Partial Public Class frmMain
           gExecutedRefMeas = gTotalRefMeas
         End If
 
-      Case classStudy.EnumStudyTypes.GageRR
+      Case classStudy.EnumStudyTypes.Type2
 
         ' All zeros means nothing has been measured yet. The run starts at part 1, operator 1,
         ' trial 0, which becomes trial 1 below.

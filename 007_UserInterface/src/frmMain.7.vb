@@ -105,7 +105,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub StandardProductionToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles StandardProductionToolStripMenuItem.Click, Study_StandardProductionToolStripMenuItem.Click
         ' Set to standard production mode
-        UpdateStudyModePanels(classStudy.EnumStudyTypes.STANDARD_PRODUCTION)
+        UpdateStudyModePanels(classStudy.EnumStudyTypes.StandardProduction)
         ' Close part program
         If (Not (modPcdFunctions.PcdPart Is Nothing)) Then
             modPcdFunctions.PcdPart.Close()
@@ -114,7 +114,7 @@ Partial Public Class frmMain
     
     Private Sub SpecialCheckToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SpecialCheckToolStripMenuItem.Click, Study_SpecialCheckToolStripMenuItem.Click
         ' Set to special check part mode
-        UpdateStudyModePanels(classStudy.EnumStudyTypes.SPECIAL_CHECK_PART)
+        UpdateStudyModePanels(classStudy.EnumStudyTypes.SpecialCheck)
         ' Close part program
         If (Not (modPcdFunctions.PcdPart Is Nothing)) Then
             modPcdFunctions.PcdPart.Close()
@@ -123,7 +123,7 @@ Partial Public Class frmMain
 
     Private Sub Study_Type1ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Type1ToolStripMenuItem.Click, Study_Type1ToolStripMenuItem.Click
         ' Set to TYPE1 study mode
-        UpdateStudyModePanels(classStudy.EnumStudyTypes.TYPE_I)
+        UpdateStudyModePanels(classStudy.EnumStudyTypes.Type1)
         ' Close part program
         If (Not (modPcdFunctions.PcdPart Is Nothing)) Then
             modPcdFunctions.PcdPart.Close()
@@ -132,7 +132,7 @@ Partial Public Class frmMain
     
     Private Sub Study_Type2ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Type2ToolStripMenuItem.Click, Study_Type2ToolStripMenuItem.Click
         ' Set to TYPE2 study mode
-        UpdateStudyModePanels(classStudy.EnumStudyTypes.TYPE_II)
+        UpdateStudyModePanels(classStudy.EnumStudyTypes.Type2)
         ' Close part program
         If (Not (modPcdFunctions.PcdPart Is Nothing)) Then
             modPcdFunctions.PcdPart.Close()
@@ -141,7 +141,7 @@ Partial Public Class frmMain
 
     Private Sub Study_Type3ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Type3ToolStripMenuItem.Click, Study_Type3ToolStripMenuItem.Click
         ' Set to TYPE3 study mode
-        UpdateStudyModePanels(classStudy.EnumStudyTypes.TYPE_III)
+        UpdateStudyModePanels(classStudy.EnumStudyTypes.Type3)
         ' Close part program
         If (Not (modPcdFunctions.PcdPart Is Nothing)) Then
             modPcdFunctions.PcdPart.Close()
@@ -150,7 +150,7 @@ Partial Public Class frmMain
 
     Private Sub Study_OnePieceToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OnePieceToolStripMenuItem.Click, Study_OnePieceToolStripMenuItem.Click
         ' Set to one piece pre-run mode
-        UpdateStudyModePanels(classStudy.EnumStudyTypes.PRE_RUN_1_PART)
+        UpdateStudyModePanels(classStudy.EnumStudyTypes.PreRunTest1Part)
         ' Close part program
         If (Not (modPcdFunctions.PcdPart Is Nothing)) Then
             modPcdFunctions.PcdPart.Close()
@@ -159,7 +159,7 @@ Partial Public Class frmMain
     
     Private Sub Study_FivePieceToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FivePieceToolStripMenuItem.Click, Study_FivePieceToolStripMenuItem.Click
         ' Set to five piece pre-run mode
-        UpdateStudyModePanels(classStudy.EnumStudyTypes.PRE_RUN_5_PART)
+        UpdateStudyModePanels(classStudy.EnumStudyTypes.PreRunTest5Parts)
         ' Close part program
         If (Not (modPcdFunctions.PcdPart Is Nothing)) Then
             modPcdFunctions.PcdPart.Close()
@@ -168,7 +168,7 @@ Partial Public Class frmMain
 
     Private Sub Study_ProcessCapabilityToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProcessCapabilityToolStripMenuItem.Click, Study_ProcessCapabilityToolStripMenuItem.Click
         ' Set to process capability mode
-        UpdateStudyModePanels(classStudy.EnumStudyTypes.PROCESS_CAPABILITY)
+        UpdateStudyModePanels(classStudy.EnumStudyTypes.ProcessCapability)
         ' Close part program
         If (Not (modPcdFunctions.PcdPart Is Nothing)) Then
             modPcdFunctions.PcdPart.Close()
@@ -177,7 +177,7 @@ Partial Public Class frmMain
 
     Private Sub Study_ToolChangeToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolChangeToolStripMenuItem.Click, Study_ToolChangeToolStripMenuItem.Click
         ' Set to tool change mode
-        UpdateStudyModePanels(classStudy.EnumStudyTypes.TOOL_CHANGE)
+        UpdateStudyModePanels(classStudy.EnumStudyTypes.ToolChange)
         ' Close part program
         If (Not (modPcdFunctions.PcdPart Is Nothing)) Then
             modPcdFunctions.PcdPart.Close()
@@ -186,7 +186,7 @@ Partial Public Class frmMain
 
     Private Sub Study_ColdStartToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ColdStartToolStripMenuItem.Click, Study_ColdStartToolStripMenuItem.Click
         ' Set to cold start mode
-        UpdateStudyModePanels(classStudy.EnumStudyTypes.COLD_START)
+        UpdateStudyModePanels(classStudy.EnumStudyTypes.ColdStartTest)
         ' Close part program
         If (Not (modPcdFunctions.PcdPart Is Nothing)) Then
             modPcdFunctions.PcdPart.Close()
@@ -195,7 +195,7 @@ Partial Public Class frmMain
 
     Private Sub Study_SpecialStudyToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SpecialStudyToolStripMenuItem.Click, Study_SpecialStudyToolStripMenuItem.Click
         ' Set to special study mode
-        UpdateStudyModePanels(classStudy.EnumStudyTypes.SPECIAL_STUDY)
+        UpdateStudyModePanels(classStudy.EnumStudyTypes.SpecialStudy)
         ' Close part program
         If (Not (modPcdFunctions.PcdPart Is Nothing)) Then
             modPcdFunctions.PcdPart.Close()
@@ -244,7 +244,7 @@ Partial Public Class frmMain
         SelectMeasurementRoutineToolStripMenuItem.Enabled = True
 
         ' Set back to default global variables
-        gEnumActiveStudyType = classStudy.EnumStudyTypes.STANDARD_PRODUCTION
+        gEnumActiveStudyType = classStudy.EnumStudyTypes.StandardProduction
         gstrActivePPName = ""
         gstrDisplayPPName = ""
         gstrActiveStudyName = ""
@@ -293,37 +293,37 @@ Partial Public Class frmMain
 
         ' Values with no case here, such as the Ford and GM types, leave every item unchecked.
         Select Case StudyType
-            Case classStudy.EnumStudyTypes.STANDARD_PRODUCTION
+            Case classStudy.EnumStudyTypes.StandardProduction
                 Study_StandardProductionToolStripMenuItem.Checked = True
                 StandardProductionToolStripMenuItem.Checked = True
-            Case classStudy.EnumStudyTypes.TYPE_I
+            Case classStudy.EnumStudyTypes.Type1
                 Study_Type1ToolStripMenuItem.Checked = True
                 Type1ToolStripMenuItem.Checked = True
-            Case classStudy.EnumStudyTypes.TYPE_II
+            Case classStudy.EnumStudyTypes.Type2
                 Study_Type2ToolStripMenuItem.Checked = True
                 Type2ToolStripMenuItem.Checked = True
-            Case classStudy.EnumStudyTypes.TYPE_III
+            Case classStudy.EnumStudyTypes.Type3
                 Study_Type3ToolStripMenuItem.Checked = True
                 Type3ToolStripMenuItem.Checked = True
-            Case classStudy.EnumStudyTypes.SPECIAL_CHECK_PART
+            Case classStudy.EnumStudyTypes.SpecialCheck
                 Study_SpecialCheckToolStripMenuItem.Checked = True
                 SpecialCheckToolStripMenuItem.Checked = True
-            Case classStudy.EnumStudyTypes.SPECIAL_STUDY
+            Case classStudy.EnumStudyTypes.SpecialStudy
                 Study_SpecialStudyToolStripMenuItem.Checked = True
                 SpecialStudyToolStripMenuItem.Checked = True
-            Case classStudy.EnumStudyTypes.COLD_START
+            Case classStudy.EnumStudyTypes.ColdStartTest
                 Study_ColdStartToolStripMenuItem.Checked = True
                 ColdStartToolStripMenuItem.Checked = True
-            Case classStudy.EnumStudyTypes.TOOL_CHANGE
+            Case classStudy.EnumStudyTypes.ToolChange
                 Study_ToolChangeToolStripMenuItem.Checked = True
                 ToolChangeToolStripMenuItem.Checked = True
-            Case classStudy.EnumStudyTypes.PROCESS_CAPABILITY
+            Case classStudy.EnumStudyTypes.ProcessCapability
                 Study_ProcessCapabilityToolStripMenuItem.Checked = True
                 ProcessCapabilityToolStripMenuItem.Checked = True
-            Case classStudy.EnumStudyTypes.PRE_RUN_1_PART
+            Case classStudy.EnumStudyTypes.PreRunTest1Part
                 Study_OnePieceToolStripMenuItem.Checked = True
                 OnePieceToolStripMenuItem.Checked = True
-            Case classStudy.EnumStudyTypes.PRE_RUN_5_PART
+            Case classStudy.EnumStudyTypes.PreRunTest5Parts
                 Study_FivePieceToolStripMenuItem.Checked = True
                 FivePieceToolStripMenuItem.Checked = True
         End Select
@@ -341,82 +341,82 @@ Partial Public Class frmMain
             InitializeMainPanels()
             ' Change to new mode
             Select Case mode
-                Case classStudy.EnumStudyTypes.STANDARD_PRODUCTION       ''' ======================================= Standard PRODUCTION
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.STANDARD_PRODUCTION
+                Case classStudy.EnumStudyTypes.StandardProduction       ''' ======================================= Standard PRODUCTION
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.StandardProduction
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sStandardProductionModeActive")
-                Case classStudy.EnumStudyTypes.SPECIAL_CHECK_PART   ''' ======================================= Special Check Part
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.SPECIAL_CHECK_PART
+                Case classStudy.EnumStudyTypes.SpecialCheck   ''' ======================================= Special Check Part
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.SpecialCheck
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sSpecialCheckModeActive")
-                Case classStudy.EnumStudyTypes.TYPE_I                      ''' ======================================= Type 1 
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.TYPE_I
+                Case classStudy.EnumStudyTypes.Type1                      ''' ======================================= Type 1 
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.Type1
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sType1ModeActive")
-                Case classStudy.EnumStudyTypes.TYPE_II                     ''' ======================================= Type 2
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.TYPE_II
+                Case classStudy.EnumStudyTypes.Type2                     ''' ======================================= Type 2
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.Type2
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sType2ModeActive")
-                Case classStudy.EnumStudyTypes.TYPE_III
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.TYPE_III
+                Case classStudy.EnumStudyTypes.Type3
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.Type3
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sType3ModeActive") ''' ======================================= Type 3
                 ' There is no case for the Ford and GM types in UpdateStudyMenuStatus, so for
                 ' these modes every check mark ends up cleared.
-                Case classStudy.EnumStudyTypes.TYPE_FORD_MOTON_1
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.TYPE_FORD_MOTON_1
+                Case classStudy.EnumStudyTypes.Linearity
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.Linearity
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sLinearityModeActive") ''' ======================================= Ford Motor Linearity
-                Case classStudy.EnumStudyTypes.TYPE_FORD_MOTON_2
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.TYPE_FORD_MOTON_2
+                Case classStudy.EnumStudyTypes.Stability
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.Stability
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sStabilityModeActive") ''' ======================================= Ford Motor Stability
-                Case classStudy.EnumStudyTypes.TYPE_FORD_MOTON_3
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.TYPE_FORD_MOTON_3
+                Case classStudy.EnumStudyTypes.AttributeStudy
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.AttributeStudy
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sAttributeModeActive") ''' ======================================= Ford Motor Attribute
-                Case classStudy.EnumStudyTypes.TYPE_FORD_MOTON_4
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.TYPE_FORD_MOTON_4
+                Case classStudy.EnumStudyTypes.Ford4
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.Ford4
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sFordType4Active") ''' ======================================= Ford Motor Type 4
-                Case classStudy.EnumStudyTypes.TYPE_FORD_MOTON_5
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.TYPE_FORD_MOTON_5
+                Case classStudy.EnumStudyTypes.Ford5
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.Ford5
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sFordType5Active") ''' ======================================= Ford Motor Type 5
-                Case classStudy.EnumStudyTypes.TYPE_GM_2_1_A_and_B
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.TYPE_GM_2_1_A_and_B
+                Case classStudy.EnumStudyTypes.GM1
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.GM1
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sGMType1AActive") ''' ======================================= GM STUDY
-                Case classStudy.EnumStudyTypes.TYPE_GM_2_2_A_and_B     '''  =========================================== GM STUDY
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.TYPE_GM_2_2_A_and_B
+                Case classStudy.EnumStudyTypes.GM2     '''  =========================================== GM STUDY
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.GM2
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sGMType2Active")
-                Case classStudy.EnumStudyTypes.STUDY_3_4_A_and_B        '''  =========================================== GM STUDY
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.STUDY_3_4_A_and_B
+                Case classStudy.EnumStudyTypes.GM3        '''  =========================================== GM STUDY
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.GM3
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sGMType3Active")
-                Case classStudy.EnumStudyTypes.PRE_RUN_1_PART                 '''  =========================================== PRE_RUN_1_PART
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.PRE_RUN_1_PART
+                Case classStudy.EnumStudyTypes.PreRunTest1Part                 '''  =========================================== PRE_RUN_1_PART
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.PreRunTest1Part
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sPreRunTest1PartActive")
-                Case classStudy.EnumStudyTypes.PRE_RUN_5_PART
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.PRE_RUN_5_PART
+                Case classStudy.EnumStudyTypes.PreRunTest5Parts
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.PreRunTest5Parts
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sPreRunTest5PartActive") '''  =========================================== PRE_RUN_5_PART
-                Case classStudy.EnumStudyTypes.PROCESS_CAPABILITY   '''  =========================================== Process Capability
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.PROCESS_CAPABILITY
+                Case classStudy.EnumStudyTypes.ProcessCapability   '''  =========================================== Process Capability
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.ProcessCapability
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sProcessCapabilityActive")
-                Case classStudy.EnumStudyTypes.TOOL_CHANGE     '''  =========================================== Tool Change
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.TOOL_CHANGE
+                Case classStudy.EnumStudyTypes.ToolChange     '''  =========================================== Tool Change
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.ToolChange
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sToolChangeActive")
-                Case classStudy.EnumStudyTypes.COLD_START    '''  =========================================== Cold Start
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.COLD_START
+                Case classStudy.EnumStudyTypes.ColdStartTest    '''  =========================================== Cold Start
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.ColdStartTest
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sColdStartActive")
-                Case classStudy.EnumStudyTypes.SPECIAL_STUDY    '''  =========================================== Special Study
-                    gEnumActiveStudyType = classStudy.EnumStudyTypes.SPECIAL_STUDY
+                Case classStudy.EnumStudyTypes.SpecialStudy    '''  =========================================== Special Study
+                    gEnumActiveStudyType = classStudy.EnumStudyTypes.SpecialStudy
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sSpecialStudyActive")
                 ' For an unknown value, the mode stays STANDARD_PRODUCTION from the reset and
@@ -512,7 +512,7 @@ Partial Public Class frmMain
         ' Everything before the last backslash of the executable path is kept, without the
         ' backslash, and the language folder is appended. For example, X:\Dir\App.exe with "de-DE"
         ' gives X:\Dir\de.
-        Return System.Windows.Forms.Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf("\")) & "\" & GetLanguageFolderNameFromCultureString(culture)
+        Return System.Windows.Forms.Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf(IO.Path.DirectorySeparatorChar)) & "\" & GetLanguageFolderNameFromCultureString(culture)
     End Function
 
     ''' <summary>
@@ -523,7 +523,7 @@ Partial Public Class frmMain
     ''' <remarks>
     ''' </remarks>
     Private Function GetNeutralHelpFileLocation() As String
-        Return System.Windows.Forms.Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf("\")) & "\" & GetLanguageFolderNameFromCultureString("")
+        Return System.Windows.Forms.Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf(IO.Path.DirectorySeparatorChar)) & "\" & GetLanguageFolderNameFromCultureString("")
     End Function
 
     ''' <summary>

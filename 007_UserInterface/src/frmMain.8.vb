@@ -160,7 +160,7 @@ Partial Public Class frmMain
 
         ' The help file must sit in the executable's folder; for "C:\App\UI.exe" the path becomes
         ' "C:\App\PCDMIS_WELDETRO.CHM".
-        HelpProviderMain.HelpNamespace = Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf("\")) & "\PCDMIS_WELDETRO.CHM"
+        HelpProviderMain.HelpNamespace = Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf(IO.Path.DirectorySeparatorChar)) & "\PCDMIS_WELDETRO.CHM"
         ' With Topic navigation the keyword is opened as a page name inside the help file.
         HelpProviderMain.SetHelpNavigator(Me, HelpNavigator.Topic)
 

@@ -301,13 +301,13 @@ SelectPartProgram:
                 gSelectedCatalog = CStr(dgvWeldetroData.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
                 Select Case gSelectedCatalog
                     Case "K4220", "K4240"
-                        ' The globals are set before Show and are the only link passed to the
-                        ' catalog form. Show is modeless and this form is only hidden, so the grid
-                        ' keeps its state.
+                        ' The globals are set before ShowDialog and are the only link passed to the
+                        ' catalog form. This modal dialog stays open, so the grid keeps its state.
                         gCatalogFormWasOpendFromForm = "SelectPP"
                         gCatalogRow = e.RowIndex
-                        frmCatalogValueSelection.Show()
-                        Me.Hide()
+                        frmCatalogValueSelection.ShowDialog()
+                        ' A closed modal dialog is kept; each selection starts from a new one.
+                        frmCatalogValueSelection.Dispose()
                 End Select
             End If
         Catch ex As Exception
@@ -1274,12 +1274,12 @@ SelectPartProgram:
             End If
         Next
 
-        ' Only keys whose WhereFrom text equals the IniFile member name and whose Status is True
+        ' Only keys whose WhereFrom text equals the UI_2 member name and whose Status is True
         ' get a row. The comparison ignores case under Option Compare Text.
         For Each myKey In myWeldeTroData.KeyFieldSettings
 
             ' Fill Key Values in dgvWeldetroData coming from the KeyFieldSettings list
-            If myKey.WhereFrom = PcdWeldetro_ObjectLibrary.classKeyField.EnumWhereFromValues.IniFile.ToString _
+            If myKey.WhereFrom = PcdWeldetro_ObjectLibrary.classKeyField.EnumWhereFromValues.UI_2.ToString _
             And myKey.Status = True Then
 
                 Dim myRow As New DataGridViewRow
@@ -1305,9 +1305,9 @@ SelectPartProgram:
                 If myKey.PredefinedValue Then
                     myDgvComboCellValue = New DataGridViewComboBoxCell
                     myDgvComboCellValue.Value = ""
-                    ' The predefined values always come from
-                    ' <gsPredefinedValuePath>\<Key>.en-US.xml, whatever gsLanguage is.
-                    Dim myDefinedFieldContent As PcdWeldetro_ObjectLibrary.CollectionDefinedFieldContents = PcdWeldetro_ObjectLibrary.CollectionDefinedFieldContents.XmlDeserializeDefinedFieldContents(gsPredefinedValuePath + "\" + myKey.Key() + ".en-US.xml")
+                    ' The predefined values come from
+                    ' <gsPredefinedValuePath>\<Key>.<gsLanguage>.xml, the file the configurator writes.
+                    Dim myDefinedFieldContent As PcdWeldetro_ObjectLibrary.CollectionDefinedFieldContents = PcdWeldetro_ObjectLibrary.CollectionDefinedFieldContents.XmlDeserializeDefinedFieldContents(gsPredefinedValuePath + "\" + myKey.Key() + "." + gsLanguage + ".xml")
 
                     'Längste Definierte Feldlänge ermitteln
                     Dim prevLength As Integer = 0

@@ -13,7 +13,9 @@ Module modPcdFunctions
     ''' already running.
     ''' </summary>
     Private Const ClaNa = "WilcoxAssociatesIncPC-DMISWndClass" ' PCDMIS class name
-    Private Declare Auto Function FindWindow Lib "user32" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
+    <System.Runtime.InteropServices.DllImport("user32", CharSet:=System.Runtime.InteropServices.CharSet.Auto)>
+    Private Function FindWindow(ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
+    End Function
 
     ''' <summary>
     ''' Returns False on any exception. PcdParts is only set when True is returned.

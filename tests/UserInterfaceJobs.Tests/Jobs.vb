@@ -1,0 +1,255 @@
+Imports System.IO
+Imports PcdWeldetro_ObjectLibrary
+Imports Xunit
+Imports STUDY = PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes
+
+''' <summary>The operator program's jobs, each through the program's own handlers.</summary>
+Public Class Jobs
+    Inherits OperatorProgram
+
+    Protected ReadOnly PartProgram As String
+    Protected ReadOnly DataFile As String
+
+    Public Sub New()
+        Dim folder As String = Path.Combine(Home, "programs")
+        Directory.CreateDirectory(folder)
+        PartProgram = Path.Combine(folder, "part.prg")
+        DataFile = Path.Combine(folder, "part.WeldetroData.xml")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "part.prg"), PartProgram)
+        File.Copy(Path.Combine(ProgramFolder, "Catalogs", "Catalog Example.dfd"), Path.Combine(folder, "catalog.dfd"))
+        WriteDataFile(DataFile, Path.Combine(folder, "catalog.dfd"))
+    End Sub
+
+    ''' <summary>The data file the configurator writes beside a part program.</summary>
+    Private Shared Sub WriteDataFile(ByVal fileName As String, ByVal catalog As String)
+        Dim d As New classWeldetroData With {.PartData = New classPartData With {.K1001 = "4711"}}
+        d.CharacteristicsData = New CollectionCharacteristicsData From {
+            New classCharacteristicData With {.CmdCounter = 0, .K0006 = "SN0001"},
+            New classCharacteristicData With {.CmdCounter = 1, .PcdId = "DIM1.X", .K2001 = "Bore X", .Nominal = "10", .UTol = "0.1", .LTol = "-0.1"},
+            New classCharacteristicData With {.CmdCounter = 2, .PcdId = "DIM1.Y", .K2001 = "Bore Y", .Nominal = "5", .UTol = "0.1", .LTol = "-0.1"}}
+        ' Key, custom name, catalog, field name, type, mandatory, length, where from, predefined, active
+        d.KeyFieldSettings = New CollectionKeyFields From {
+            New classKeyField("K1001", "", "", "Part number", "A", True, "30", "UI_2", False, True),
+            New classKeyField("K1003", "", "K4220", "Machines", "A", False, "40", "UI_2", False, True),
+            New classKeyField("K0012", "", "", "Machine", "I", False, "10", "UI_2", False, True),
+            New classKeyField("K2205", "", "", "Parts", "I", False, "5", "UI_2", False, True),
+            New classKeyField("K2220", "", "", "Operators", "I", False, "5", "UI_2", False, True),
+            New classKeyField("K2221", "", "", "Trials", "I", False, "5", "UI_2", False, True),
+            New classKeyField("K2222", "", "", "Reference measurements", "I", False, "5", "UI_2", False, True),
+            New classKeyField("K0006", "", "", "Part ident", "A", True, "14", "UI_1", False, True),
+            New classKeyField("K0008", "", "", "Operator", "I", True, "10", "UI_1", False, True),
+            New classKeyField("K0015", "", "", "Cause", "I", False, "5", "UI_1", True, True),
+            New classKeyField("K0014", "", "K4090", "Inspector", "A", False, "20", "UI_1", False, True),
+            New classKeyField("K0061", "", "K4220", "Machines", "A", False, "40", "UI_1", False, True),
+            New classKeyField("K0062", "", "K4240", "Process parameters", "A", False, "40", "UI_1", False, True)}
+        d.InterfaceSettings = New classWeldetroInterfaceSettings
+        d.CatalogFile = New classCatalogFile(catalog)
+        d.XMLSerializeWeldetroData(fileName)
+    End Sub
+
+    Protected ReadOnly Property Grid As DataGridView
+        Get
+            Return Ctl(Of DataGridView)(Main, "dgvKeySettings")
+        End Get
+    End Property
+
+    Protected ReadOnly Property Results As DataGridView
+        Get
+            Return Ctl(Of DataGridView)(Main, "dgvStatusLastPart")
+        End Get
+    End Property
+
+    Protected Function KeyRow(ByVal grid As DataGridView, ByVal key As String) As DataGridViewRow
+        Return grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = key)
+    End Function
+
+    ''' <summary>File|Select part program: the dialog shows the part program last used, answered with OK.</summary>
+    Protected Sub SelectPartProgram(Optional ByVal answer As Action(Of UserInterface.frmSelectPartProgram) = Nothing)
+        Ctl(Of Label)(Main, "lblSelectMeasurementRoutine").Text = PartProgram
+        WhenShown(Of UserInterface.frmSelectPartProgram)(
+            Sub(d)
+                If answer IsNot Nothing Then answer(d)
+                Click(d, "btnOK")
+            End Sub)
+        RunJob(Sub() Invoke(Main, "SelectMeasurementRoutineToolStripMenuItem_Click", Main, EventArgs.Empty))
+    End Sub
+
+    ''' <summary>The dialog's "add new study": a new name, then the part program browsed to, and the study keys.</summary>
+    Protected Sub SelectNewStudy(ByVal name As String, ByVal keys As Dictionary(Of String, String))
+        SelectPartProgram(
+            Sub(d)
+                Ctl(Of CheckBox)(d, "chkAddNewStudy").Checked = True
+                Ctl(Of TextBox)(d, "txtNewStudyName").Text = name
+                ' what Browse does with the file chosen
+                Ctl(Of TextBox)(d, "txtMeasurementRoutine").Text = PartProgram
+                d.FillCharDataInDataGridView(classWeldetroData.XmlDeserializeWeldetroData(DataFile))
+                For Each k In keys
+                    KeyRow(Ctl(Of DataGridView)(d, "dgvWeldetroData"), k.Key).Cells(2).Value = k.Value
+                Next
+            End Sub)
+    End Sub
+
+    ''' <summary>Start, then wait until the host has executed the part program and the run is closed.</summary>
+    Protected Sub Measure()
+        If CStr(KeyRow(Grid, "K0008").Cells(2).Value) = "" Then KeyRow(Grid, "K0008").Cells(2).Value = "7"
+        Click(Main, "btnStart")
+        Assert.True(WaitFor(Function() CBool(Member(Main, "EndOfExecution")) AndAlso Not Ctl(Of Timer)(Main, "TimerEndProgram").Enabled), "the run did not end")
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub SelectingAPartProgramCopiesItAndFillsTheMainWindow()
+        ' first without the mandatory part number: refused with a message, nothing copied
+        SelectPartProgram(Sub(d) KeyRow(Ctl(Of DataGridView)(d, "dgvWeldetroData"), "K1001").Cells(2).Value = "")
+        Assert.Single(Messages)
+        Assert.False(Directory.Exists(DataPath("TemporaryFiles/Std_Prod")))
+
+        SelectPartProgram()
+        Dim copy As String = DataPath("TemporaryFiles/Std_Prod/part.prg")
+        Assert.True(File.Exists(copy))
+        Dim written As String = Directory.GetFiles(DataPath("TemporaryFiles/Std_Prod"), "part_StandardProduction_*.WeldetroData.xml").Single()
+        Assert.Equal("4711", classWeldetroData.XmlDeserializeWeldetroData(written).PartData.K1001)
+        Assert.True(File.Exists(DataPath("Catalogs/K4220.WeldetroCatalog.xml")))
+        Assert.Equal({"K0006", "K0008", "K0015", "K0014", "K0061", "K0062"}, Grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToArray())
+        Assert.True(Ctl(Of Button)(Main, "btnStart").Enabled)
+        Assert.Equal(PartProgram, Ctl(Of Label)(Main, "lblSelectMeasurementRoutine").Text)
+    End Sub
+
+    <Fact>
+    Public Sub MainGridOffersPredefinedAndCatalogValuesAndMarksMandatoryCells()
+        SelectPartProgram()
+        Assert.Equal("SN0002", KeyRow(Grid, "K0006").Cells(2).Value)
+        Assert.Contains("1 | Production", DirectCast(KeyRow(Grid, "K0015").Cells(2), DataGridViewComboBoxCell).Items.Cast(Of String)())
+        Assert.Contains("(1) [Inspector 1] [I1] []", DirectCast(KeyRow(Grid, "K0014").Cells(2), DataGridViewComboBoxCell).Items.Cast(Of String)())
+        Assert.True(Main.CheckForErrorsInDataGrid())
+        Assert.NotEqual("", KeyRow(Grid, "K0008").Cells(2).ErrorText)
+        KeyRow(Grid, "K0008").Cells(2).Value = "7"
+        Assert.False(Main.CheckForErrorsInDataGrid())
+    End Sub
+
+    <Fact>
+    Public Sub CatalogSelectionWritesTheChosenValuesBackIntoTheMainGrid()
+        SelectPartProgram()
+        For Each catalogKey As String In {"K0061", "K0062"}
+            Dim row As DataGridViewRow = KeyRow(Grid, catalogKey)
+            WhenShown(Of UserInterface.frmCatalogValueSelection)(
+                Sub(c)
+                    If catalogKey = "K0062" Then
+                        ' a process parameter's value, chosen in the lower grid
+                        Ctl(Of DataGridView)(c, "dgvProcessParameterValue").Rows(0).Cells("colSelect").Value = True
+                    Else
+                        Dim values As DataGridView = Ctl(Of DataGridView)(c, "dgvCatalogValues1")
+                        values.Rows(values.Rows.Count - 1).Cells("colChecked").Value = True
+                    End If
+                    Click(c, "btnOK")
+                End Sub)
+            RunJob(Sub() Invoke(Main, "dgvKeySettings_CellClick", Grid, New DataGridViewCellEventArgs(4, row.Index)))
+        Next
+        Assert.Empty(Messages)
+        Assert.Equal("2", KeyRow(Grid, "K0061").Cells(2).Value)
+        Assert.Equal("[1 0]", KeyRow(Grid, "K0062").Cells(2).Value)
+    End Sub
+
+    <Fact>
+    Public Sub CatalogSelectionFromThePartProgramDialogReachesItsGrid()
+        SelectPartProgram() ' imports the catalogs
+        Dim chosen As String = Nothing
+        SelectPartProgram(
+            Sub(d)
+                Dim row As DataGridViewRow = KeyRow(Ctl(Of DataGridView)(d, "dgvWeldetroData"), "K1003")
+                WhenShown(Of UserInterface.frmCatalogValueSelection)(
+                    Sub(c)
+                        Ctl(Of DataGridView)(c, "dgvCatalogValues1").Rows(0).Cells("colChecked").Value = True
+                        Click(c, "btnOK")
+                    End Sub)
+                Invoke(d, "dgvWeldetroData_CellClick", Ctl(Of DataGridView)(d, "dgvWeldetroData"), New DataGridViewCellEventArgs(4, row.Index))
+                chosen = CStr(row.Cells(2).Value)
+            End Sub)
+        Assert.Equal("", String.Join("|", Messages))
+        Assert.Equal("1", chosen)
+        Dim written As String = Directory.GetFiles(DataPath("TemporaryFiles/Std_Prod"), "*.WeldetroData.xml").Single()
+        Assert.Equal("1", classWeldetroData.XmlDeserializeWeldetroData(written).PartData.K1003)
+    End Sub
+
+    <Fact>
+    Public Sub StartRunsThePartProgramAndShowsEachDimension()
+        SelectPartProgram()
+        Measure()
+        Assert.Empty(Messages)
+        Assert.Equal({"Bore X", "Bore Y"}, Results.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value)).ToArray())
+        ' the hidden flag beside the smiley: 1 in tolerance (green), 0 out of tolerance (red)
+        Assert.Equal({1, 0}, Results.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CInt(r.Cells(3).Value)).ToArray())
+        Assert.Equal("SN0003", KeyRow(Grid, "K0006").Cells(2).Value)
+        Assert.Equal(3, Ctl(Of ToolStripProgressBar)(Main, "ProgressBar").Maximum)
+        Assert.True(Ctl(Of Button)(Main, "btnStart").Enabled)
+        ' a second Start attaches to the host that is still running
+        Measure()
+        Assert.Equal("SN0004", KeyRow(Grid, "K0006").Cells(2).Value)
+    End Sub
+
+    <Fact>
+    Public Sub AStudyRunsPartAfterPartAndLeavesTheOpenListWhenComplete()
+        Invoke(Main, "Study_Type2ToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        SelectNewStudy("GRR-1", New Dictionary(Of String, String) From {{"K2205", "2"}, {"K2220", "1"}, {"K2221", "2"}})
+        Assert.True(File.Exists(DataPath("TemporaryFiles/Studies/GRR-1/part.prg")))
+        Assert.Contains("GRR-1", File.ReadAllText(DataPath("OpenStudies.xml")))
+        Dim steps As New List(Of String)
+        For run As Integer = 1 To 4
+            steps.Add(String.Format("{0}/{1}/{2}", GetGlobal("gExecutedOperators"), GetGlobal("gExecutedParts"), GetGlobal("gExecutedTrials")))
+            Measure()
+        Next
+        Assert.Equal({"1/1/1", "1/1/2", "1/2/1", "1/2/2"}, steps.ToArray())
+        Assert.Empty(Messages)
+        Assert.DoesNotContain("GRR-1", File.ReadAllText(DataPath("OpenStudies.xml")))
+        Assert.Equal(STUDY.StandardProduction, GetGlobal("gEnumActiveStudyType"))
+        Assert.True(Ctl(Of ToolStripMenuItem)(Main, "Study_StandardProductionToolStripMenuItem").Checked)
+        Assert.False(Ctl(Of Button)(Main, "btnStart").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub AnInterruptedStudyIsResumedFromTheDialogsList()
+        Invoke(Main, "Study_Type2ToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        SelectNewStudy("GRR-2", New Dictionary(Of String, String) From {{"K2205", "2"}, {"K2220", "1"}, {"K2221", "2"}})
+        Measure()
+        Click(Main, "btnInterruptStudy")
+        Assert.Equal(STUDY.StandardProduction, GetGlobal("gEnumActiveStudyType"))
+        Invoke(Main, "Study_Type2ToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        SelectPartProgram(Sub(d) Ctl(Of ComboBox)(d, "cboStudyName").SelectedItem = "GRR-2")
+        Assert.Equal("", String.Join("|", Messages))
+        Assert.Equal("GRR-2", GetGlobal("gstrActiveStudyName"))
+        Assert.Equal("1/1/2", String.Format("{0}/{1}/{2}", GetGlobal("gExecutedOperators"), GetGlobal("gExecutedParts"), GetGlobal("gExecutedTrials")))
+    End Sub
+
+    <Fact>
+    Public Sub SetupIsSavedAndItsMachineNumberBecomesK0012()
+        SelectPartProgram() ' imports the catalogs, K4070 among them
+        WhenShown(Of UserInterface.frmSetup)(
+            Sub(s)
+                Dim machines As ComboBox = Ctl(Of ComboBox)(s, "cboGageNumber")
+                machines.Text = CStr(machines.Items(0))
+                Ctl(Of CheckBox)(s, "chkCopyCADFile").Checked = True
+                Click(s, "btnOK")
+            End Sub)
+        RunJob(Sub() Invoke(Main, "SetupToolStripMenuItem_Click", Nothing, EventArgs.Empty))
+        Assert.Equal("(1) [Bore diameter] [BD] [1]", Setting("sMachineNumber"))
+        Assert.True(CBool(Setting("blnCopyCadFile")))
+        Dim machine As String = Nothing
+        SelectPartProgram(Sub(d) machine = CStr(KeyRow(Ctl(Of DataGridView)(d, "dgvWeldetroData"), "K0012").Cells(2).Value))
+        Assert.Equal("(1) [Bore diameter] [BD] [1]", machine)
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsVersionAndBuild()
+        Dim version As String = Nothing, build As String = Nothing
+        WhenShown(Of UserInterface.FormAbout)(
+            Sub(a)
+                version = Ctl(Of Label)(a, "lblProductVersion").Text
+                build = Ctl(Of Label)(a, "lblBuildNumber").Text
+                Click(a, "btnClose")
+            End Sub)
+        RunJob(Sub() Invoke(Main, "AboutToolStripMenuItem_Click", Nothing, EventArgs.Empty))
+        Dim v As Version = Program.GetName().Version
+        Assert.Equal(String.Format("{0}.{1} (RC)", v.Major, v.Minor), version)
+        Assert.Matches("^x(86|64) Build # \d+$", build)
+    End Sub
+End Class
