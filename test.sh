@@ -7,7 +7,7 @@ runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.cons
 mapfile -t assemblies < <(find tests -path '*/bin/*' -name '*.Tests.dll' | sort)
 export MONO_IOMAP=all
 status=0
-xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "${assemblies[@]}" -noshadow -xml tests/results.xml || status=$?
+timeout 2400 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "${assemblies[@]}" -noshadow -xml tests/results.xml || status=$?
 python3 - <<'PY'
 import xml.etree.ElementTree as ET
 a = ET.parse('tests/results.xml').getroot().findall('assembly')

@@ -17,7 +17,12 @@ Module modMain
         Application.EnableVisualStyles()
         Application.DoEvents()
 
-        Application.Run(MyFormMain)
+        ' Under Mono, Application.Exit called in Load disposes the form before Run has shown it, and
+        ' Run then fails on the disposed form. The program has ended its work by then.
+        Try
+            Application.Run(MyFormMain)
+        Catch ex As ObjectDisposedException
+        End Try
 
     End Sub
 
