@@ -107,8 +107,6 @@ Public Class classStudy
         StabilityLinearity
         LinearityTrial
         TrialLinearityStability
-        OnlySetup
-        OnlyLegacyData
         MeasurementUncertaintyGUM
         GehaltsreiheGUM
         Gehaltsreihe

@@ -137,6 +137,7 @@ Partial Public Class frmKFieldSetup
         If dgvKFieldList.Columns(e.ColumnIndex).Name = "colMaxLength" Then
             dgvKFieldList.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Color.LightGray
             dgvKFieldList.Rows(e.RowIndex).Cells(e.ColumnIndex).ReadOnly = True
+            dgvKFieldList.Columns(e.ColumnIndex).ReadOnly = True
         End If
 
         ' With no change, the font is left as it was.
@@ -183,13 +184,17 @@ Partial Public Class frmKFieldSetup
         ' only allow to edit fielld MaxLength
         If dgvKFieldList.Columns(myMouseLocation.ColumnIndex).Name <> "colMaxLength" Then
             e.Cancel = True
+            ' A runtime that opens the grid's menu over a column with a menu of its own (Mono) shows the column's menu instead.
+            If dgvKFieldList.Columns(myMouseLocation.ColumnIndex).ContextMenuStrip IsNot Nothing Then dgvKFieldList.Columns(myMouseLocation.ColumnIndex).ContextMenuStrip.Show(Cursor.Position)
         End If
     End Sub
     ''' <summary>
-    ''' The cell stays writable only until CellEndEdit sets it read-only again.
+    ''' The cell, and its column, which Mono also checks, stay writable only until CellEndEdit sets
+    ''' them read-only again.
     ''' </summary>
     Private Sub EditToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditToolStripMenuItem.Click
         With dgvKFieldList.Rows(myMouseLocation.RowIndex).Cells(myMouseLocation.ColumnIndex)
+            .OwningColumn.ReadOnly = False
             .ReadOnly = False
             .Style.BackColor = Color.AntiqueWhite
             dgvKFieldList.CurrentCell = dgvKFieldList.Rows(myMouseLocation.RowIndex).Cells(myMouseLocation.ColumnIndex)

@@ -293,9 +293,9 @@ Dunn:
                 End If
                 If CheckForErrorsInDataGrid() = True Then Exit Sub
 
-                ' Setup-only and legacy-data studies show a prompt to press Start instead of the
+                ' Standard production and special check show a prompt to press Start instead of the
                 ' operator, part and trial progress.
-                If gEnumActiveStudyType <> classStudy.EnumStudyTypes.OnlySetup And gEnumActiveStudyType <> classStudy.EnumStudyTypes.OnlyLegacyData Then
+                If gEnumActiveStudyType <> classStudy.EnumStudyTypes.StandardProduction And gEnumActiveStudyType <> classStudy.EnumStudyTypes.SpecialCheck Then
                     sText = String.Format(gRM.GetString("sOperLoadPartTrial"), (gExecutedOperators), (gExecutedParts), (gExecutedTrials))
                     lblOperatorMessage.Text = sText
                     lblOperatorMessage.Refresh()

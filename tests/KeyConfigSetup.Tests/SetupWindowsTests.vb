@@ -19,20 +19,19 @@ Public Class SetupWindowsTests
         keys.XMLSerializeKeyFields(DataPath("Settings/" & name))
     End Sub
 
+    ''' <summary>The main window, not yet shown: showing it runs its Load, which finds the key
+    ''' configurations, and makes it visible, which builds the grids.</summary>
     Private Function MainWindow() As frmMain
         Settings.ParsedCatalogXMLFilesPath = DataPath("Catalogs")
         Settings.strPredefinedValuePath = DataPath("PredefinedValues")
-        Dim main As New frmMain()
-        SetGlobal("gListOfKeyConfigFiles", Invoke(main, "SearchForExistingConfigFiles", DataPath("Settings")))
-        main.FillKFieldSettingFilesIntoComboBox()
-        Return main
+        Return New frmMain()
     End Function
 
     <Fact>
     Public Sub KeyConfigurationChoiceListsTheFilesAndRebuildsTheGrids()
         WriteKeyConfiguration("First.qdascfg.xml", "K1005", "K2003")
         WriteKeyConfiguration("Second.qdascfg.xml", "K1005", "K2005")
-        Dim main As frmMain = MainWindow()
+        Dim main As frmMain = Shown(MainWindow())
         Dim combo As ToolStripComboBox = Control(Of ToolStripComboBox)(main, "KFieldSettingsToolComboBox")
         Assert.Equal({"FIRST.QDASCFG.XML", "SECOND.QDASCFG.XML"}, combo.Items.Cast(Of String).OrderBy(Function(s) s))
 
@@ -46,7 +45,6 @@ Public Class SetupWindowsTests
         Assert.True(columns.Contains("K2005"))
         Assert.False(columns.Contains("K2003"))
         Assert.Equal("K1005", Control(Of DataGridView)(main, "dgvPartData").Rows(0).Cells(0).Value)
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -63,13 +61,14 @@ Public Class SetupWindowsTests
         WriteKeyConfiguration("Cat.qdascfg.xml", "K2003")
         Settings.strLastWeldetroConfigFileName = "Cat.qdascfg.xml"
         Settings.DefaultCatalogFile = dialog.CurrentCatalogFileName
+        Settings.CurrentCatalogFile = dialog.CurrentCatalogFileName
         Dim main As frmMain = MainWindow()
         main.ConvertWeldetroCatalogToXMLFiles()
         Assert.True(IO.File.Exists(DataPath("Catalogs/K4090.WeldetroCatalog.xml")))
-        main.SetupDataGrid()
+        Shown(main)
         Dim column As DataGridViewComboBoxColumn = CType(Control(Of DataGridView)(main, "dgvCharacteristicsData").Columns("K2003"), DataGridViewComboBoxColumn)
         Assert.Contains("(1) [Inspector 1] [I1]", column.Items.Cast(Of String))
-        main.Dispose()
+        Assert.Equal("Catalog Example", Control(Of ToolStripTextBox)(main, "CatalogNameToolStripTextBox").Text)
     End Sub
 
     <Fact>
@@ -83,12 +82,19 @@ Public Class SetupWindowsTests
         keys.Add(New classKeyField("K2004", "", "", "Material", "I5", False, "5", "WELDETRO_CFG", True, True))
         SetGlobal("gMyKeyList", keys)
 
+        Dim file As String = DataPath("PredefinedValues/K1005.de-DE.xml")
+        Dim values As New CollectionDefinedFieldContents
+        values.Add(New classDefinedFieldContent With {.Value = "A", .Description = "First"})
+        values.XMLSerializeDefinedFieldContents(file)
+        values.XMLSerializeDefinedFieldContents(DataPath("PredefinedValues/K2004.de-DE.xml"))
+
         Dim f As frmDefinedFieldContents = Shown(New frmDefinedFieldContents())
         Dim list As ListBox = Control(Of ListBox)(f, "listKeys")
         Assert.Equal({"K1005 -- Text", "K2004 -- Material"}, list.Items.Cast(Of String))
         Dim grid As DataGridView = Control(Of DataGridView)(f, "dgvPredefinedValues")
         Assert.False(grid.Columns("colValue").ReadOnly)
-        Control(Of BindingSource)(f, "CollectionDefinedFieldContentsBindingSource").Add(New classDefinedFieldContent With {.Value = "A", .Description = "First"})
+        Assert.Equal("A", grid.Rows(0).Cells("colValue").Value)
+        grid.Rows(0).Cells("colDescription").Value = "Changed"
 
         ' A fixed key's values cannot be changed.
         list.SelectedIndex = 1
@@ -96,9 +102,9 @@ Public Class SetupWindowsTests
         Assert.False(grid.AllowUserToAddRows)
 
         Invoke(f, "SavePredefinedValues")
-        Dim saved As CollectionDefinedFieldContents = CollectionDefinedFieldContents.XmlDeserializeDefinedFieldContents(DataPath("PredefinedValues/K1005.de-DE.xml"))
+        Dim saved As CollectionDefinedFieldContents = CollectionDefinedFieldContents.XmlDeserializeDefinedFieldContents(file)
         Assert.Equal("A", saved(0).Value)
-        Assert.Equal("First", saved(0).Description)
+        Assert.Equal("Changed", saved(0).Description)
     End Sub
 
     Private Function StudySettings() As frmStudySettings

@@ -34,7 +34,10 @@ Public Class Jobs
         Assert.True(Main.CheckForErrorsInDataGrid())
         Assert.NotEqual("", KeyRow(Grid, "K0008").Cells(2).ErrorText)
         KeyRow(Grid, "K0008").Cells(2).Value = "7"
-        Assert.False(Main.CheckForErrorsInDataGrid())
+        Invoke(Main, "dgvKeySettings_CellEndEdit", Grid, New DataGridViewCellEventArgs(2, KeyRow(Grid, "K0008").Index))
+        Assert.Equal("", KeyRow(Grid, "K0008").Cells(2).ErrorText)
+        Assert.Equal(DirectCast(GetGlobal("gRM"), Resources.ResourceManager).GetString("sLoadPPPressStart"), Ctl(Of Label)(Main, "lblOperatorMessage").Text)
+        Assert.True(Ctl(Of Button)(Main, "btnStart").Enabled)
     End Sub
 
     <Fact>
@@ -95,6 +98,28 @@ Public Class Jobs
         ' a second Start attaches to the host that is still running
         Measure()
         Assert.Equal("SN0004", KeyRow(Grid, "K0006").Cells(2).Value)
+    End Sub
+
+    <Fact>
+    Public Sub PauseContinueAndAbortActOnTheRun()
+        SelectPartProgram()
+        KeyRow(Grid, "K0008").Cells(2).Value = "7"
+        Dim strings As Resources.ResourceManager = DirectCast(GetGlobal("gRM"), Resources.ResourceManager)
+        Click(Main, "btnStart")
+        Click(Main, "btnPause_Continue")
+        Assert.Equal(strings.GetString("sContinue"), Ctl(Of Button)(Main, "btnPause_Continue").Text)
+        Assert.False(WaitFor(Function() CBool(Member(Main, "EndOfExecution")), 2), "a paused run went on")
+        Click(Main, "btnPause_Continue")
+        Assert.True(WaitFor(Function() CBool(Member(Main, "EndOfExecution")) AndAlso Not Ctl(Of Timer)(Main, "TimerEndProgram").Enabled))
+        Application.DoEvents()
+        Assert.Equal("SN0003", KeyRow(Grid, "K0006").Cells(2).Value)
+
+        Click(Main, "btnStart")
+        Click(Main, "btnAbort")
+        Assert.True(WaitFor(Function() CBool(Member(Main, "EndOfExecution")) AndAlso Not Ctl(Of Timer)(Main, "TimerEndProgram").Enabled))
+        Application.DoEvents()
+        Assert.Equal(strings.GetString("sUserCancelExecution"), Ctl(Of Label)(Main, "lblOperatorMessage").Text)
+        Assert.Empty(Messages)
     End Sub
 
     <Fact>

@@ -3,6 +3,9 @@ Imports System.Reflection
 Imports System.Resources
 Imports PcdWeldetro_ObjectLibrary
 
+' One program, one set of globals and one UI thread: the tests run one after another
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Reaches the operator program's Friend globals, its settings and its default form instances, and
 ''' gives each test its own data folder (HOME points the shell32 stand-in at it) filled as the

@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.IO
 Imports PcdWeldetro_ObjectLibrary
 Imports Xunit
@@ -28,8 +29,13 @@ Public Class Rules
         Assert.DoesNotContain("S-" & type.ToString(), File.ReadAllText(DataPath("OpenStudies.xml")))
     End Sub
 
-    <Fact>
-    Public Sub QIRuntimeIsStartedWithDataFileStudyTypeAndTargetFolder()
+    ''' <summary>QI_Runtime gets the data file, the study type and the target folder: the part program's folder, or the default folder's tree.</summary>
+    <Theory>
+    <InlineData(classWeldetroInterfaceSettings.EnumFolder.PartProgramFolder)>
+    <InlineData(classWeldetroInterfaceSettings.EnumFolder.DefaultFolder)>
+    Public Sub QIRuntimeIsStartedWithDataFileStudyTypeAndTargetFolder(ByVal folderSetting As classWeldetroInterfaceSettings.EnumFolder)
+        Dim settings As New classWeldetroInterfaceSettings With {.FolderSetting = folderSetting, .DefaultFolder = Path.Combine(Home, "export")}
+        settings.XMLSerializeInterfaceSettings(DataPath("Settings/Settings.XML"))
         SetSetting("blnCallRuntimeinPP", False)
         SelectPartProgram()
         Dim runtime As Process = DirectCast(GetGlobal("gProcRunTime"), Process)
@@ -39,6 +45,10 @@ Public Class Rules
             Assert.Equal(Path.Combine(ProgramFolder, "QI_Runtime.exe"), runtime.StartInfo.FileName)
             Dim dataFile As String = CStr(GetGlobal("gstrActiveWeldetroDataFileName"))
             Dim folder As String = Path.GetDirectoryName(CStr(GetGlobal("gstrActivePPName")))
+            If folderSetting = classWeldetroInterfaceSettings.EnumFolder.DefaultFolder Then
+                folder = Path.Combine(Home, "export") & "\Std_Prod"
+                Assert.True(Directory.Exists(folder)) ' the tree the main window makes at its start
+            End If
             Assert.Equal("""" & dataFile & """ ""StandardProduction"" """ & folder & """", runtime.StartInfo.Arguments)
         Finally
             Try
@@ -46,6 +56,35 @@ Public Class Rules
             Catch
             End Try
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub StudyKeysOutsideTheStudySettingsFallBackToTheirDefault()
+        Dim settings As New classStudyKeySettings("2", New classKeyValues("5", "1", "10", False), New classKeyValues("0", "0", "0", False),
+                                                  New classKeyValues("1", "1", "3", False), New classKeyValues("2", "1", "5", False), New classKeyValues("0", "0", "0", False))
+        settings.XMLSerializeWeldetroData(DataPath("Settings/Type2.StudySettings.XML"))
+        Main.UpdateStudyModePanels(STUDY.Type2)
+        SelectNewStudy("S-range", New Dictionary(Of String, String) From {{"K2205", "99"}, {"K2221", "3"}})
+        Assert.Equal("", String.Join("|", Messages))
+        Assert.Equal(5, GetGlobal("gTotalParts"))
+        Assert.Equal(3, GetGlobal("gTotalTrials"))
+        Assert.Equal(1, GetGlobal("gTotalOperators"))
+    End Sub
+
+    <Fact>
+    Public Sub ANewStudyIsNotCreatedWhileMandatoryValuesAreMissing()
+        Main.UpdateStudyModePanels(STUDY.Type2)
+        SelectNewStudy("S-refused", New Dictionary(Of String, String) From {{"K1001", ""}, {"K2205", "2"}, {"K2220", "1"}, {"K2221", "2"}})
+        Assert.Single(Messages)
+        Assert.False(Directory.Exists(DataPath("TemporaryFiles/Studies/S-refused")))
+        Assert.DoesNotContain("S-refused", File.ReadAllText(DataPath("OpenStudies.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyMandatoryMainGridValueIsAnnouncedWhenTheGridIsFilled()
+        SelectPartProgram()
+        Invoke(Main, "SetupDataGridArea")
+        Assert.Equal(Color.Red, Ctl(Of Label)(Main, "lblOperatorMessage").BackColor)
     End Sub
 
     ''' <summary>modK0006: the part ident splits into its text and trailing counter, and the counter counts up keeping its width.</summary>
