@@ -139,7 +139,13 @@ Public Class EditingTests
     ''' <summary>An edited cell is checked against its key: type, length, and K2001 never empty; fixing it clears the mark.</summary>
     <Fact>
     Public Sub EditedCellsAreCheckedAgainstTheirKey()
+        Dim keys As PcdWeldetro_ObjectLibrary.CollectionKeyFields = PcdWeldetro_ObjectLibrary.CollectionKeyFields.XmlDeserializeKeyFields(DataPath("Settings/Default.qdascfg.xml"))
+        keys.Search("K2411").Status = True
+        keys.Search("K2212").Mandatory = True
+        keys.XMLSerializeKeyFields(DataPath("Settings/Default.qdascfg.xml"))
         StartAndNew("BRACKET.prg")
+        Dim rm As Resources.ResourceManager = CType(GetGlobal("gRM"), Resources.ResourceManager)
+        Assert.Equal(rm.GetString("sMandatoryField"), Row("DIM1.X").Cells("K2212").ErrorText)
         Dim edit = Sub(column As String, value As String)
                        Dim cell As DataGridViewCell = Row("DIM1.X").Cells(column)
                        SetMember(Main, "myValueBeforeEdit", CStr(cell.FormattedValue))
@@ -149,12 +155,14 @@ Public Class EditingTests
         edit("K2022", "three")
         edit("K2211", New String("x"c, 41))
         edit("K2001", "")
+        edit("K2411", "someday")
+        edit("K2212", "Fixture 7")
 
-        Dim rm As Resources.ResourceManager = CType(GetGlobal("gRM"), Resources.ResourceManager)
-        Assert.Equal({rm.GetString("sInvalidData"), rm.GetString("sOutOfMaxLimitation"), rm.GetString("sNotToBeEmpty")},
-                     {"K2022", "K2211", "K2001"}.Select(Function(c) Row("DIM1.X").Cells(c).ErrorText).ToArray())
+        Assert.Equal({rm.GetString("sInvalidData"), rm.GetString("sOutOfMaxLimitation"), rm.GetString("sNotToBeEmpty"), rm.GetString("sInvalidData"), ""},
+                     {"K2022", "K2211", "K2001", "K2411", "K2212"}.Select(Function(c) Row("DIM1.X").Cells(c).ErrorText).ToArray())
         Assert.True(CBool(Invoke(Main, "HasError")))
         edit("K2022", "4")
-        Assert.Equal("", Row("DIM1.X").Cells("K2022").ErrorText)
+        edit("K2411", "2026-12-15")
+        Assert.Equal({"", ""}, {Row("DIM1.X").Cells("K2022").ErrorText, Row("DIM1.X").Cells("K2411").ErrorText})
     End Sub
 End Class

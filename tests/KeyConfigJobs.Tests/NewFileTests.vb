@@ -38,8 +38,9 @@ Public Class NewFileTests
     End Sub
 
     ''' <summary>Trace fields fill the part rows of keys taken from the trace, a part comment gives
-    ''' K2002 where that key is taken from the comment, and a signed minus tolerance is kept as the
-    ''' host option says.</summary>
+    ''' K2002 where that key is taken from the comment, a signed minus tolerance is kept as the host
+    ''' option says, a true position frame gives its X and Y components with half its tolerance, and
+    ''' the dimensions inside a toolkit command are read as the top-level ones.</summary>
     <Fact>
     Public Sub TraceFieldsPartCommentsAndSignedMinusTolerancesAreReadAsTheKeyConfigurationAndHostSay()
         Dim keys As CollectionKeyFields = CollectionKeyFields.XmlDeserializeKeyFields(DataPath("Settings/Default.qdascfg.xml"))
@@ -53,5 +54,10 @@ Public Class NewFileTests
         Assert.Equal("-0.050", Row("DIM1.Y").Cells("LTol").Value)
         Assert.Equal("-0.010", Row("KEYIN1.D").Cells("LTol").Value)
         Assert.Equal("-0.020", Row("FCF1.PLN1.FLATNESS").Cells("LTol").Value)
+        Dim tp As String() = {"FCF2.CIR1.TP", "FCF2.CIR1.X", "FCF2.CIR1.Y"}
+        Assert.Equal({"0.100", "0.050", "0.050"}, tp.Select(Function(id) CStr(Row(id).Cells("UTol").Value)).ToArray())
+        Assert.Equal({"0.000", "5.000", "7.000"}, tp.Select(Function(id) CStr(Row(id).Cells("Nominal").Value)).ToArray())
+        Assert.Equal({"5.000", "0.100", "-0.100"}, {Row("TKDIM.X").Cells("Nominal").Value, Row("TKDIM.X").Cells("UTol").Value, Row("TKDIM.X").Cells("LTol").Value})
+        Assert.Equal({"30.000", "0.500", "-0.500"}, {Row("TKKEY.A").Cells("Nominal").Value, Row("TKKEY.A").Cells("UTol").Value, Row("TKKEY.A").Cells("LTol").Value})
     End Sub
 End Class

@@ -41,7 +41,12 @@ Public Class UpdateTests
             CType(Member(form, "FindToolStripMenuItem"), ToolStripMenuItem).PerformClick()
             Assert.Equal(Row("DIM1.Y").Cells("UID"), Characteristics.CurrentCell)
 
+            CType(Member(form, "UnselectAllToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+            header.Items(0).Checked = False
+            header.Items(1).Checked = False
+            Assert.False(CType(Member(form, "btnUpdate"), Button).Enabled)
             CType(Member(form, "SelectAllToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+            header.Items(0).Checked = True
             header.Items(1).Checked = False
             CType(Member(form, "btnUpdate"), Button).PerformClick()
 

@@ -41,7 +41,6 @@ Public MustInherit Class Workspace
         Settings.strPredefinedValuePath = DataPath("PredefinedValues")
         Settings.strLastWeldetroConfigFileName = "Default.qdascfg.xml"
         Settings.bCheckDuplicationsForK2001AfterEdit = True
-        If IO.File.Exists("/tmp/i7b/K2009.en-US.xml") Then IO.File.Copy("/tmp/i7b/K2009.en-US.xml", DataPath("PredefinedValues/K2009.en-US.xml"), True) ' DEBUG
     End Sub
 
     ''' <summary>Copies a part program of the test data into this workspace and makes it the host's open program.</summary>

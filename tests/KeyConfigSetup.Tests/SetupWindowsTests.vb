@@ -199,12 +199,12 @@ Public Class SetupWindowsTests
     Public Sub LanguageMenuChecksTheChosenLanguageOnly()
         Dim main As New frmMain()
         Dim items As ToolStripItemCollection = Control(Of ToolStripMenuItem)(main, "menuLanguage").DropDownItems
-        For Each culture As String In {"en-US", "ko-KR", "zh-CHT", "sv-SE"}
-            Invoke(main, "UpdateLanguageMenuItem", culture)
-            Dim chosen As String = CType(Member(main, "menuLanguage"), ToolStripMenuItem).DropDownItems.Cast(Of ToolStripMenuItem).Single(Function(i) i.Checked).Name
-            Assert.Equal(If(culture = "en-US", "menuEnglish", If(culture = "ko-KR", "menuKorean", If(culture = "zh-CHT", "menuChineseTraditional", "menuSwedish"))), chosen)
-        Next
         Assert.Equal(14, items.Count)
+        Dim expected As New Dictionary(Of String, String) From {{"en-US", "menuEnglish"}, {"ko-KR", "menuKorean"}, {"zh-CHT", "menuChineseTraditional"}, {"sv-SE", "menuSwedish"}}
+        For Each pair As KeyValuePair(Of String, String) In expected
+            Invoke(main, "UpdateLanguageMenuItem", pair.Key)
+            Assert.Equal(pair.Value, items.Cast(Of ToolStripMenuItem).Single(Function(i) i.Checked).Name)
+        Next
         main.Dispose()
     End Sub
 

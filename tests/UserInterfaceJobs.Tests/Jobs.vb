@@ -169,8 +169,11 @@ Public Class Jobs
         Assert.Equal("(1) [Bore diameter] [BD] [1]", Setting("sMachineNumber"))
         Assert.True(CBool(Setting("blnCopyCadFile")))
         Dim machine As String = Nothing
+        File.WriteAllText(Path.ChangeExtension(PartProgram, ".CAD"), "cad")
+        SetSetting("strLastPartPrgPath", Path.GetDirectoryName(PartProgram)) ' the folder browsed to
         SelectPartProgram(Sub(d) machine = CStr(KeyRow(Ctl(Of DataGridView)(d, "dgvWeldetroData"), "K0012").Cells(2).Value))
         Assert.Equal("(1) [Bore diameter] [BD] [1]", machine)
+        Assert.True(File.Exists(DataPath("TemporaryFiles/Std_Prod/part.CAD")))
     End Sub
 
     <Fact>

@@ -84,6 +84,7 @@ Public MustInherit Class PartProgramSession
                 Ctl(Of CheckBox)(d, "chkAddNewStudy").Checked = True
                 Ctl(Of TextBox)(d, "txtNewStudyName").Text = name
                 ' what Browse does with the file chosen
+                d.GetType().GetField("WeldetroDataLoadComplete", Any).SetValue(d, False)
                 Ctl(Of TextBox)(d, "txtMeasurementRoutine").Text = PartProgram
                 d.FillCharDataInDataGridView(classWeldetroData.XmlDeserializeWeldetroData(DataFile))
                 For Each k In keys

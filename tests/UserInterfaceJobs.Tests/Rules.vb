@@ -39,6 +39,8 @@ Public Class Rules
         SetSetting("blnCallRuntimeinPP", False)
         SelectPartProgram()
         Dim runtime As Process = DirectCast(GetGlobal("gProcRunTime"), Process)
+        Dim folderBefore As String = Directory.GetCurrentDirectory()
+        Directory.SetCurrentDirectory(Home) ' QI_Runtime starts in this folder
         Try
             Measure()
             Assert.Empty(Messages)
@@ -51,6 +53,7 @@ Public Class Rules
             End If
             Assert.Equal("""" & dataFile & """ ""StandardProduction"" """ & folder & """", runtime.StartInfo.Arguments)
         Finally
+            Directory.SetCurrentDirectory(folderBefore)
             Try
                 runtime.Kill()
             Catch
@@ -65,7 +68,7 @@ Public Class Rules
         settings.XMLSerializeWeldetroData(DataPath("Settings/Type2.StudySettings.XML"))
         Main.UpdateStudyModePanels(STUDY.Type2)
         SelectNewStudy("S-range", New Dictionary(Of String, String) From {{"K2205", "99"}, {"K2221", "3"}})
-        Assert.Equal("", String.Join("|", Messages))
+        Assert.Empty(Messages)
         Assert.Equal(5, GetGlobal("gTotalParts"))
         Assert.Equal(3, GetGlobal("gTotalTrials"))
         Assert.Equal(1, GetGlobal("gTotalOperators"))
