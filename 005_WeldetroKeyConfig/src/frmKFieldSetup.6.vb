@@ -9,6 +9,7 @@ Partial Public Class frmKFieldSetup
     Inherits System.Windows.Forms.Form
 
 #Region "Member variables"
+    Private rowsMarkedBeforeRightClick As New List(Of DataGridViewRow)
 #End Region
 
 #Region "Privat Methods"
@@ -184,9 +185,19 @@ Partial Public Class frmKFieldSetup
         ' only allow to edit fielld MaxLength
         If dgvKFieldList.Columns(myMouseLocation.ColumnIndex).Name <> "colMaxLength" Then
             e.Cancel = True
-            ' A runtime that opens the grid's menu over a column with a menu of its own (Mono) shows the column's menu instead.
-            If dgvKFieldList.Columns(myMouseLocation.ColumnIndex).ContextMenuStrip IsNot Nothing Then dgvKFieldList.Columns(myMouseLocation.ColumnIndex).ContextMenuStrip.Show(Cursor.Position)
+            ' A runtime that opens the grid's menu over a column with a menu of its own (Mono) shows the
+            ' column's menu instead, with the rows marked again that its right-click unmarked.
+            If dgvKFieldList.Columns(myMouseLocation.ColumnIndex).ContextMenuStrip IsNot Nothing Then
+                dgvKFieldList.ClearSelection()
+                For Each markedRow As DataGridViewRow In rowsMarkedBeforeRightClick
+                    markedRow.Selected = True
+                Next
+                dgvKFieldList.Columns(myMouseLocation.ColumnIndex).ContextMenuStrip.Show(Cursor.Position)
+            End If
         End If
+    End Sub
+    Private Sub dgvKFieldList_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles dgvKFieldList.CellMouseDown
+        If e.Button = MouseButtons.Right Then rowsMarkedBeforeRightClick = dgvKFieldList.SelectedRows.Cast(Of DataGridViewRow)().ToList()
     End Sub
     ''' <summary>
     ''' The cell, and its column, which Mono also checks, stay writable only until CellEndEdit sets

@@ -16,8 +16,8 @@ Partial Public Class frmMain
 #Region "Context Menu Actions"
 
     Private Sub ContextMenuCellValue_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuCellValue.Opening
-        ' Read-only columns get no menu at all.
-        If dgvCharacteristicsData.Columns(myMouseLocation.ColumnIndex).ReadOnly = True Then
+        ' Header cells (the menu is also the grid's, see SetupContextMenus) and read-only columns get no menu at all.
+        If myMouseLocation Is Nothing OrElse myMouseLocation.RowIndex < 0 OrElse myMouseLocation.ColumnIndex < 0 OrElse dgvCharacteristicsData.Columns(myMouseLocation.ColumnIndex).ReadOnly = True Then
             e.Cancel = True
         Else
             'v1.2
