@@ -95,7 +95,7 @@ Partial Public Class frmMain
 
         ' Predefined and catalog keys are chosen from a list, so their length and date format are
         ' not checked.
-        If gMyKeyList.Search(CStr(dgvPartData.Rows(e.RowIndex).Cells(0).FormattedValue)).PredefinedValue Or gMyKeyList.Search(CStr(dgvPartData.Rows(e.RowIndex).Cells(0).FormattedValue)).Catalog IsNot Nothing Then
+        If gMyKeyList.Search(CStr(dgvPartData.Rows(e.RowIndex).Cells(0).FormattedValue)).PredefinedValue Or Not String.IsNullOrEmpty(gMyKeyList.Search(CStr(dgvPartData.Rows(e.RowIndex).Cells(0).FormattedValue)).Catalog) Then
             Exit Sub
         End If
 

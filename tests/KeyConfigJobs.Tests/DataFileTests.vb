@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-''' <summary>Save, Close, Open and Recent files of the data file (*.WeldetroData.xml).</summary>
+''' <summary>Save, Save As, Copy To, Close, Open and Recent files of the data file (*.WeldetroData.xml).</summary>
 Public Class DataFileTests
     Inherits Workspace
 

@@ -164,5 +164,11 @@ Public Class EditingTests
         edit("K2022", "4")
         edit("K2411", "2026-12-15")
         Assert.Equal({"", ""}, {Row("DIM1.X").Cells("K2022").ErrorText, Row("DIM1.X").Cells("K2411").ErrorText})
+
+        Dim part As DataGridView = CType(Member(Main, "dgvPartData"), DataGridView)
+        Dim k1900 As DataGridViewRow = part.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "K1900")
+        k1900.Cells(1).Value = New String("x"c, 256)
+        Invoke(Main, "dgvPartData_CellEndEdit", part, New DataGridViewCellEventArgs(1, k1900.Index))
+        Assert.Equal(rm.GetString("sOutOfMaxLimitation"), k1900.Cells(1).ErrorText)
     End Sub
 End Class

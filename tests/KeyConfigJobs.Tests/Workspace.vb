@@ -63,22 +63,36 @@ Public MustInherit Class Workspace
     End Sub
 
     ''' <summary>
-    ''' Answers the next message boxes the program shows, in order, so no test waits on one; the
-    ''' texts they showed are collected in Messages.
+    ''' Answers the next message boxes the program shows, in order; the texts they showed are
+    ''' collected in Messages. A box nobody expected is cancelled and fails the test, so no test
+    ''' waits on one.
     ''' </summary>
     Protected Sub Answer(ParamArray answers() As DialogResult)
-        Dim pending As New Queue(Of DialogResult)(answers)
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso pending.Count > 0 Then
-                                       Messages.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & CStr(Member(f, "msgbox_text")))
-                                       f.DialogResult = pending.Dequeue()
-                                   End If
-                               Next
-                               If pending.Count = 0 Then t.Stop()
-                           End Sub
-        t.Start()
+        For Each a As DialogResult In answers
+            pending.Enqueue(a)
+        Next
+    End Sub
+
+    Private ReadOnly pending As New Queue(Of DialogResult)
+    Private ReadOnly unexpected As New List(Of String)
+    Private WithEvents boxes As New Timer With {.Interval = 50, .Enabled = True}
+
+    Private Sub AnswerBoxes() Handles boxes.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                Dim text As String = CStr(Member(f, "msgbox_text"))
+                Messages.Add(text)
+                If pending.Count = 0 Then unexpected.Add(text)
+                f.DialogResult = If(pending.Count > 0, pending.Dequeue(), DialogResult.Cancel)
+            ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                If chosen IsNot Nothing Then
+                    Pick(f)
+                Else
+                    unexpected.Add(f.Text)
+                    f.DialogResult = DialogResult.Cancel
+                End If
+            End If
+        Next
     End Sub
 
     Protected ReadOnly Messages As New List(Of String)
@@ -88,30 +102,28 @@ Public MustInherit Class Workspace
 
     ''' <summary>Picks the given path in the next file or folder dialog the program shows, then OK.</summary>
     Protected Sub Choose(ByVal path As String)
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If f.GetType().Name = "DialogForm" AndAlso f.Visible Then
-                                       Dim dialog As Object = Member(f, "owner")
-                                       If TypeOf dialog Is FolderBrowserDialog Then
-                                           CType(dialog, FolderBrowserDialog).SelectedPath = path
-                                           f.DialogResult = DialogResult.OK
-                                       Else
-                                           Offered = CType(dialog, FileDialog).FileName
-                                           ' A file dialog takes the name typed into it when its Save or Open button is pressed.
-                                           Dim all As New List(Of Control) From {f}
-                                           For i As Integer = 0 To Integer.MaxValue
-                                               If i >= all.Count Then Exit For
-                                               all.AddRange(all(i).Controls.Cast(Of Control))
-                                           Next
-                                           all.OfType(Of ComboBox).First(Function(c) c.Text = CType(dialog, FileDialog).FileName).Text = path
-                                           all.OfType(Of Button).First(Function(b) b.Text.Contains("Save") OrElse b.Text.Contains("Open")).PerformClick()
-                                       End If
-                                       t.Stop()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
+        chosen = path
+    End Sub
+
+    Private chosen As String
+
+    Private Sub Pick(ByVal f As Form)
+        Dim dialog As Object = Member(f, "owner")
+        If TypeOf dialog Is FolderBrowserDialog Then
+            CType(dialog, FolderBrowserDialog).SelectedPath = chosen
+            f.DialogResult = DialogResult.OK
+        Else
+            Offered = CType(dialog, FileDialog).FileName
+            ' A file dialog takes the name typed into it when its Save or Open button is pressed.
+            Dim all As New List(Of Control) From {f}
+            For i As Integer = 0 To Integer.MaxValue
+                If i >= all.Count Then Exit For
+                all.AddRange(all(i).Controls.Cast(Of Control))
+            Next
+            all.OfType(Of ComboBox).First(Function(c) c.Text = Offered).Text = chosen
+            all.OfType(Of Button).First(Function(b) b.Text.Contains("Save") OrElse b.Text.Contains("Open")).PerformClick()
+        End If
+        chosen = Nothing
     End Sub
 
     Protected Shared Function DataPath(ByVal name As String) As String
@@ -175,6 +187,7 @@ Public MustInherit Class Workspace
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        boxes.Dispose()
         ' Disposing does not close the window, so no save question comes up.
         If Main IsNot Nothing Then Main.Dispose()
         Dim log As LogManager = CType(GetGlobal("gLogManager"), LogManager)
@@ -188,5 +201,6 @@ Public MustInherit Class Workspace
             Directory.Delete(Root, True)
         Catch ex As IOException
         End Try
+        If unexpected.Count > 0 Then Throw New Xunit.Sdk.XunitException("Unexpected message: " & String.Join(" | ", unexpected))
     End Sub
 End Class
