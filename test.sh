@@ -4,7 +4,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build Weldetro.slnx -nologo -v q
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
-mapfile -t assemblies < <(find tests -path '*/bin/*' -name '*.Tests.dll' | sort)
+mapfile -t assemblies < <(find "$PWD/tests" -path '*/bin/*' -name '*.Tests.dll' | sort)
 export MONO_IOMAP=all
 status=0
 timeout 2400 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "${assemblies[@]}" -noshadow -xml tests/results.xml || status=$?
