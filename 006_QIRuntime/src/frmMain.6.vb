@@ -105,12 +105,14 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' The DirectoryInfo constructor only checks path syntax (it throws on empty, invalid or too
-    ''' long paths). A well-formed folder that does not exist still returns True.
+    ''' The DirectoryInfo constructor only checks path syntax (it throws on invalid or too long
+    ''' paths). A well-formed folder that does not exist still returns True. An empty folder, as the
+    ''' operator program passes it for the schedule folder, is taken from the interface settings.
     ''' </summary>
     Private Function IsValidPath(ByVal pathName As String) As Boolean
 
         Try
+            If pathName = "" Then Return True
             Dim di As New System.IO.DirectoryInfo(pathName)
             Return True
         Catch ex As Exception

@@ -101,6 +101,24 @@ Public Class Jobs
     End Sub
 
     <Fact>
+    Public Sub TheRunStartsQIRuntimeWhichWritesTheMeasuredValuesIntoTheTargetFolder()
+        SetSetting("blnCallRuntimeinPP", False)
+        SelectPartProgram()
+        ' Settings.XML as shipped names the part program's folder; the schedule folder passes an
+        ' empty one, and QI_Runtime falls back to the data folder's Data
+        For Each target As String In {"TemporaryFiles/Std_Prod", "Data"}
+            RunJob(AddressOf Measure)
+            Dim runtime As Process = DirectCast(GetGlobal("gProcRunTime"), Process)
+            If Not runtime.WaitForExit(30000) Then runtime.Kill() : Assert.True(False, "QI_Runtime did not end")
+            Assert.Subset(New HashSet(Of String)(File.ReadAllLines(DataPath(target & "/0001.dfq"))),
+                          New HashSet(Of String) From {"K1001 4711", "K2001/1 Bore X", "K0001/1 10.02", "K0001/2 5.3"})
+            DirectCast(GetGlobal("gMyInterfaceSettings"), classWeldetroInterfaceSettings).FolderSetting = classWeldetroInterfaceSettings.EnumFolder.ScheduleFolder
+            DirectCast(GetGlobal("gMyWeldetroData"), classWeldetroData).InterfaceSettings.FolderSetting = classWeldetroInterfaceSettings.EnumFolder.ScheduleFolder
+        Next
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
     Public Sub PauseContinueAndAbortActOnTheRun()
         SelectPartProgram()
         KeyRow(Grid, "K0008").Cells(2).Value = "7"

@@ -32,7 +32,7 @@ Public MustInherit Class PartProgramSession
             New classCharacteristicData With {.CmdCounter = 2, .PcdId = "DIM1.Y", .K2001 = "Bore Y", .Nominal = "5", .UTol = "0.1", .LTol = "-0.1"}}
         ' Key, custom name, catalog, field name, type, mandatory, length, where from, predefined, active
         d.KeyFieldSettings = New CollectionKeyFields From {
-            New classKeyField("K1001", "", "", "Part number", "A", True, "30", "UI_2", False, True),
+            New classKeyField("K1001", "", "", "Part number", "AN", True, "30", "UI_2", False, True),
             New classKeyField("K1003", "", "K4220", "Machines", "A", False, "40", "UI_2", False, True),
             New classKeyField("K0012", "", "", "Machine", "I", False, "10", "UI_2", False, True),
             New classKeyField("K2205", "", "", "Parts", "I", False, "5", "UI_2", False, True),
@@ -44,8 +44,11 @@ Public MustInherit Class PartProgramSession
             New classKeyField("K0015", "", "", "Cause", "I", False, "5", "UI_1", True, True),
             New classKeyField("K0014", "", "K4090", "Inspector", "A", False, "20", "UI_1", False, True),
             New classKeyField("K0061", "", "K4220", "Machines", "A", False, "40", "UI_1", False, True),
-            New classKeyField("K0062", "", "K4240", "Process parameters", "A", False, "40", "UI_1", False, True)}
-        d.InterfaceSettings = New classWeldetroInterfaceSettings
+            New classKeyField("K0062", "", "K4240", "Process parameters", "A", False, "40", "UI_1", False, True),
+            New classKeyField("K2001", "", "", "Characteristic", "AN", False, "20", "WELDETRO_CFG", False, True),
+            New classKeyField("K0001", "", "", "Measured value", "F", False, "20", "PCD_DIM", False, True)}
+        ' the interface settings as the configurator copies them into the data file
+        d.InterfaceSettings = classWeldetroInterfaceSettings.XmlDeserializeInterfaceSettings(Path.Combine(ProgramFolder, "Settings", "Settings.XML"))
         d.CatalogFile = New classCatalogFile(catalog)
         d.XMLSerializeWeldetroData(fileName)
     End Sub
