@@ -60,6 +60,8 @@ Partial Public Class frmMain
         If e.ColumnIndex <> 1 Or e.RowIndex < 0 Then
             Exit Sub
         End If
+        ' A value the user typed (not one the program fills in) changes the data file.
+        If dgvPartData.IsCurrentCellInEditMode Then SetFileDirty(True)
 
         ' A blank mandatory value gets an error. Any other non-blank value clears an existing
         ' error and lowers the count by one.

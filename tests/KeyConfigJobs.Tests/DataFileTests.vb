@@ -83,6 +83,24 @@ Public Class DataFileTests
     End Sub
 
     <Fact>
+    Public Sub APartDataValueTypedByTheUserMarksTheOpenedFileChanged()
+        StartAndNew("BRACKET.prg")
+        Invoke(Main, "SaveFile")
+        Invoke(Main, "CloseFile")
+        Assert.True(CBool(Invoke(Main, "OpenFile", DataFile)))
+        Assert.False(CBool(Member(Main, "IsFileDirty")))
+
+        Dim part As DataGridView = CType(Member(Main, "dgvPartData"), DataGridView)
+        part.CurrentCell = part.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "K1900").Cells(1)
+        part.BeginEdit(True)
+        part.EditingControl.Text = "Note"
+        part.EndEdit()
+
+        Assert.Equal("Note", PartValue("K1900"))
+        Assert.True(CBool(Member(Main, "IsFileDirty")))
+    End Sub
+
+    <Fact>
     Public Sub ClosingTheWindowWithCancelInTheSaveQuestionKeepsItOpen()
         StartAndNew("BRACKET.prg")
 
