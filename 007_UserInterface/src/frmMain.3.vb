@@ -369,7 +369,7 @@ Partial Public Class frmMain
                 'Serialize OpenStudies.xml after each measurement run, to avoid loosing all data in case of an application crash
                 Call gMyStudiesList.XMLSerializeStudies(FileManager.GetSystemVisibleDataPath & "\OpenStudies.xml")
 
-            ElseIf TerminationType = 1 And gEnumActiveStudyType = STUDY.EnumStudyTypes.StandardProduction Then
+            ElseIf TerminationType = 1 And (gEnumActiveStudyType = STUDY.EnumStudyTypes.StandardProduction Or gEnumActiveStudyType = STUDY.EnumStudyTypes.SpecialCheck) Then
                 lblOperatorMessage.Text = gRM.GetString("sLoadNewPart")
                 lblOperatorMessage.Refresh()
 

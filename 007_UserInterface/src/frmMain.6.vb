@@ -347,9 +347,8 @@ Partial Public Class frmMain
 
       Case classStudy.EnumStudyTypes.Type1
 
-        ' The comparison uses the value left from the previous call. The new value is the stored
-        ' position plus one, capped at the total.
-        If gExecutedRefMeas < (gTotalRefMeas - 1) Then
+        ' The new value is the stored position plus one, capped at the total.
+        If gMyWeldetroData.CurrentRefMeas < (gTotalRefMeas - 1) Then
           gExecutedRefMeas = gMyWeldetroData.CurrentRefMeas + 1
         Else
           gExecutedRefMeas = gTotalRefMeas

@@ -29,6 +29,29 @@ Public Class Rules
         Assert.DoesNotContain("S-" & type.ToString(), File.ReadAllText(DataPath("OpenStudies.xml")))
     End Sub
 
+    ''' <summary>A reference measurement study resumed after its first run goes on with the second.</summary>
+    <Fact>
+    Public Sub AResumedReferenceStudyGoesOnWithItsNextMeasurement()
+        Main.UpdateStudyModePanels(STUDY.Type1)
+        SelectNewStudy("REF-1", New Dictionary(Of String, String) From {{"K2222", "3"}})
+        Measure()
+        Click(Main, "btnInterruptStudy")
+        Main.UpdateStudyModePanels(STUDY.Type1)
+        SelectPartProgram(Sub(d) Ctl(Of ComboBox)(d, "cboStudyName").SelectedItem = "REF-1")
+        Assert.Empty(Messages)
+        Assert.Equal(2, GetGlobal("gExecutedRefMeas"))
+    End Sub
+
+    ''' <summary>A completed special check run asks for the next part, as production does; only a cancel says cancelled.</summary>
+    <Fact>
+    Public Sub ACompletedSpecialCheckRunAsksForTheNextPart()
+        Invoke(Main, "SpecialCheckToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        SelectPartProgram()
+        Measure()
+        Assert.Empty(Messages)
+        Assert.Equal(DirectCast(GetGlobal("gRM"), Resources.ResourceManager).GetString("sLoadNewPart"), Ctl(Of Label)(Main, "lblOperatorMessage").Text)
+    End Sub
+
     ''' <summary>QI_Runtime gets the data file, the study type and the target folder: the part program's folder, or the default folder's tree.</summary>
     <Theory>
     <InlineData(classWeldetroInterfaceSettings.EnumFolder.PartProgramFolder)>
