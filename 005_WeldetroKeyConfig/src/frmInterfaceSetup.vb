@@ -323,7 +323,7 @@ Public Class frmInterfaceSetup
             RadioButtonDfdDfx.Checked = True
         End If
 
-        ' Any value other than Attr255 shows as 256 here, while saving maps each radio button to
+        ' Any value other than A_255 shows as 256 here, while saving maps each radio button to
         ' its own value.
         If WeldetroInterfaceSettings.Attribute = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumAttribute.A_255 Then
             RadioButtonAttribute255.Checked = True

@@ -83,7 +83,7 @@ Partial Public Class frmKFieldSetup
 
             ' The generic checks above read colCatalog, colPredefinedValue and colWhereFrom before
             ' the cases below write them. A value assigned in a case, such as the catalog K4220
-            ' for K0005 or the source Setup for K0001, feeds those checks only on the next call.
+            ' for K0005 or the source PCD_DIM for K0001, feeds those checks only on the next call.
             ' The key match is case-insensitive because of Option Compare Text. A key not listed
             ' here gets only the generic rules. This method never sets ReadOnly to False on
             ' colStatus, colMandatory or colWhereFrom, so a lock set there stays for as long as
@@ -92,7 +92,7 @@ Partial Public Class frmKFieldSetup
 
                 ' K0001, K0002, K0004 and K0100 are fully fixed: status and mandatory on, no
                 ' predefined value, no catalog and a fixed source, all locked. They differ only in
-                ' the source: Setup for K0001 and K0002, None for K0004 and K0100.
+                ' the source: PCD_DIM for K0001 and K0002, SYST for K0004 and K0100.
                 Case "K0001" ' Bereich,Version,Schluesselfeldstandard,Sprachen setzen 
                     newrow.Cells("colStatus").Value = True
                     newrow.Cells("colStatus").Style.BackColor = Color.LightGray
@@ -108,7 +108,7 @@ Partial Public Class frmKFieldSetup
                     newrow.Cells("colCatalog").Style.BackColor = Color.LightGray
                     newrow.Cells("colCatalog").ReadOnly = True
 
-                    ' The cell receives the enum member name as text, here "Setup". That is the
+                    ' The cell receives the enum member name as text, here "PCD_DIM". That is the
                     ' same string form as the UI_1, UI_2 and UI_3 values compared above.
                     newrow.Cells("colWhereFrom").Value = classKeyField.EnumWhereFromValues.PCD_DIM.ToString
                     newrow.Cells("colWhereFrom").Style.BackColor = Color.LightGray

@@ -64,7 +64,7 @@ Partial Public Class frmKFieldSetup
             cellWhereFrom.Items.Remove(classKeyField.EnumWhereFromValues.SYST.ToString)
         End If
 
-        ' UserInterface, InspectionPlan and InspectionPart are removed together, and only when the
+        ' UI_1, UI_2 and UI_3 are removed together, and only when the
         ' current value is none of the three. If it is any of them, all three stay.
         If UserInterface And Not strValue = classKeyField.EnumWhereFromValues.UI_1.ToString Then
             If Not strValue = classKeyField.EnumWhereFromValues.UI_2.ToString Then
@@ -98,7 +98,7 @@ Partial Public Class frmKFieldSetup
 
         CurrentKey.Key = Key
         CurrentKey.CustomFieldName = CustFieldName
-        ' With eNull, Catalog is left unset on the new key.
+        ' With No_Catalog_Selected, Catalog is left unset on the new key.
         If Not Catalog = classWeldetroMainCatalog.EnumWeldetroCatalogNames.No_Catalog_Selected Then
             CurrentKey.Catalog = Catalog.ToString
         End If

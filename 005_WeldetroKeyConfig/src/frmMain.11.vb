@@ -83,10 +83,8 @@ Partial Public Class frmMain
                             .Cells("CmdCounter").Value = charData.CmdCounter
                             .Cells("UID").Value = charData.UID
                             .Cells("CmdTypePicture").Value = ConvertCmdTypeToPicture(charData.CmdType, intSortType)
-                            ' The DirectCast works only because column index 2 is the
-                            ' CmdTypePicture column and its cell was swapped for an ImageCell just
-                            ' above; if the columns are reordered, this cast throws and the Catch
-                            ' ends the fill.
+                            ' The DirectCast works because the CmdTypePicture column's cells are
+                            ' ImageCells (its template, else column index 2 is swapped just above).
                             DirectCast(.Cells("CmdTypePicture"), ImageCell).SortType = intSortType
                             .Cells("PcdId").Value = charData.PcdId
                             .Cells("Nominal").Value = charData.Nominal

@@ -183,8 +183,8 @@ Partial Public Class frmMain
                                     ' dimension is X -> location
                                     Case "X"
                                         ' Under Option Compare Text these letter comparisons
-                                        ' ignore case. D and DF map to DF, R and PR to DI, and A
-                                        ' and PA to AN. Any letter not listed becomes undefined.
+                                        ' ignore case. D and DF map to CD, R and PR to DI, and A
+                                        ' and PA to AN. Any letter not listed becomes _M.
                                         .CharacteristicType = CharacteristicTypeEnum.LX
                                         ' dimension is Y -> location
                                     Case "Y"

@@ -9,7 +9,7 @@ Partial Public Class frmMain
 
 
     ''' <summary>
-    ''' Any measurement type not listed keeps SpecificValuesNeeded as its characteristic type.
+    ''' Any measurement type not listed keeps _M as its characteristic type.
     ''' </summary>
     Private Function ConvertToGMCharacteristicType(ByVal pcdmisType As PCDLRN.OBTYPE) As PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum
 

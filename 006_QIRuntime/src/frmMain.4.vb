@@ -163,7 +163,7 @@ Partial Public Class frmMain
                     End If
 
                     ' A marked command that is not skipped gets attribute "0". A skipped or
-                    ' unmarked command gets "255" under the NichtIO setting and "256" under any
+                    ' unmarked command gets "255" under the A_255 setting and "256" under any
                     ' other setting.
                     If pcdCmd.Marked Then
                         If pcdCmd.Skipped Then

@@ -30,7 +30,7 @@ Module modWeldetroExport
     Private Sub InitializeStudyTypeForWeldetroData(ByRef weldetroData As PcdWeldetro_ObjectLibrary.classWeldetroData, ByVal studyType As String)
 
         ' K2202 is set on entry 0 only, and only when it has no value yet, so a study type already
-        ' present in the data wins. Study types not listed here, including GENERAL, leave K2202
+        ' present in the data wins. Study types not listed here, including StandardProduction, leave K2202
         ' untouched. The codes are written as text because the key writers work on string values.
         Select Case studyType
             Case PcdWeldetro_ObjectLibrary.classStudy.EnumStudyTypes.CHECKING_VERIFICATION_SCRAP_RECUT.ToString 'CheckingVerificationScrapRecut
@@ -462,7 +462,7 @@ Module modWeldetroExport
             Select Case weldetroAsciiFileFolder
                 Case ""
                     ' An empty folder argument means the folder comes from the interface settings.
-                    ' PartProgramLocation and TraceFolderLocation both resolve to gPartProgFolder,
+                    ' PartProgramFolder and TraceFolderLocation both resolve to gPartProgFolder,
                     ' and only if that directory exists.
                     If MyWeldetroDataList.InterfaceSettings.FolderSetting = PcdWeldetro_ObjectLibrary.classWeldetroInterfaceSettings.EnumFolder.DefaultFolder Then
                         weldetroAsciiFileFolder = MyWeldetroDataList.InterfaceSettings.DefaultFolder
@@ -520,7 +520,7 @@ Module modWeldetroExport
                     If Not String.IsNullOrEmpty(seg2Str) Then
                         ' A separator goes in only when something already follows the folder's
                         ' trailing "\". So empty segments never leave doubled or leading
-                        ' separators. Example: with separator "_", segments PartNumber "P1", an
+                        ' separators. Example: with separator "_", segments PartName "P1", an
                         ' empty one and SerialNumber "S7", the name becomes "<folder>\P1_S7".
                         If sRetVal.Substring(sRetVal.Length - 1, 1) <> "\" Then
                             sRetVal &= sepStr

@@ -419,7 +419,7 @@ Partial Public Class frmMain
                     gEnumActiveStudyType = classStudy.EnumStudyTypes.SpecialStudy
                     UpdateStudyMenuStatus(gEnumActiveStudyType)
                     lblMode.Text = gRM.GetString("sSpecialStudyActive")
-                ' For an unknown value, the mode stays STANDARD_PRODUCTION from the reset and
+                ' For an unknown value, the mode stays StandardProduction from the reset and
                 ' lblMode shows standard production. The menu check marks keep whatever they
                 ' showed before.
                 Case Else
