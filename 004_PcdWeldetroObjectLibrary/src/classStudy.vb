@@ -154,6 +154,9 @@ Public Class classStudy
         AP
         EI
         RI
+
+        'operator program (007): a study type its study setup names beside GehaltsreiheGUM, no counterpart above
+        GehaltsreihenGUM
     End Enum
 
 #End Region

@@ -292,9 +292,9 @@ Partial Public Class frmMain
           'Nothing changed 
         Else
           Select Case gEnumActiveStudyType
-            Case classStudy.EnumStudyTypes.Type1, classStudy.EnumStudyTypes.Type2, classStudy.EnumStudyTypes.Linearity, classStudy.EnumStudyTypes.ProcessCapability, classStudy.EnumStudyTypes.HoleDiameterGauge, classStudy.EnumStudyTypes.Gehaltsreihe, classStudy.EnumStudyTypes.GehaltsreiheGUM, classStudy.EnumStudyTypes.VDA5_OnePartRepeatability, classStudy.EnumStudyTypes.VDA5_Type1, classStudy.EnumStudyTypes.VDA5_Linearity
+            Case classStudy.EnumStudyTypes.Type1, classStudy.EnumStudyTypes.Type2, classStudy.EnumStudyTypes.Linearity, classStudy.EnumStudyTypes.ProcessCapability, classStudy.EnumStudyTypes.HoleDiameterGauge, classStudy.EnumStudyTypes.Gehaltsreihe, classStudy.EnumStudyTypes.GehaltsreihenGUM, classStudy.EnumStudyTypes.VDA5_OnePartRepeatability, classStudy.EnumStudyTypes.VDA5_Type1, classStudy.EnumStudyTypes.VDA5_Linearity
               ' An empty key field counts as 1. A non-numeric value throws to the outer handler.
-              ' GehaltsreiheGUM is taken here, so its own case below is not reached.
+              ' GehaltsreihenGUM here and GehaltsreiheGUM below are separate enum members.
               If gMyWeldetroData.CharacteristicsData(0).K2205 <> "" Then gTotalParts = CInt(gMyWeldetroData.CharacteristicsData(0).K2205) Else gTotalParts = 1
               If gMyWeldetroData.CharacteristicsData(0).K2220 <> "" Then gTotalOperators = CInt(gMyWeldetroData.CharacteristicsData(0).K2220) Else gTotalOperators = 1
               If gMyWeldetroData.CharacteristicsData(0).K2221 <> "" Then gTotalTrials = CInt(gMyWeldetroData.CharacteristicsData(0).K2221) Else gTotalTrials = 1
