@@ -111,7 +111,7 @@ Public Class FindReplaceManager
 
          'Need to match the cell with search text
          If findOption.MatchCase = True Then
-            If cellValue = searchText Then
+            If String.Equals(cellValue, searchText) Then
                ' On a match the ByRef indexes become the 1-based position of the match. On no
                ' match they are left untouched.
                rowIndex = cell.RowIndex + 1
@@ -535,7 +535,7 @@ Public Class FindReplaceManager
                'All replacing in the options for match whole word
                If findOption.MatchCase = True Then
                   'The replacing options for match case
-                  If cellValue.ToUpper = searchText.ToUpper And Not (cell.ReadOnly) Then
+                  If String.Equals(cellValue, searchText) And Not (cell.ReadOnly) Then
 
                      If IsCellComboBoxType(cell) Then 'For combo box
                         For Each s As String In cboCell.Items

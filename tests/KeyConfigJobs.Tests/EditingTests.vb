@@ -43,6 +43,8 @@ Public Class EditingTests
         Assert.Equal(before, ReplaceAll("CIR1", "BORE", False, True))
         Assert.Equal(before, ReplaceAll("cir1", "BORE", True, False))
         Assert.Equal("DIM1.X.BORE,DIM1.Y.BORE,KEYIN1.D,FCF1.PLN1.FLATNESS.PLN1", ReplaceAll("cir1", "BORE", False, False))
+        Assert.Equal("DIM1.X.BORE,DIM1.Y.BORE,KEYIN1.D,FCF1.PLN1.FLATNESS.PLN1", ReplaceAll("keyin1.d", "KEY", True, True))
+        Assert.Equal("0 item(s) replaced.", Messages.Last())
         Assert.Equal("DIM1.X.BORE,DIM1.Y.BORE,KEY,FCF1.PLN1.FLATNESS.PLN1", ReplaceAll("KEYIN1.D", "KEY", True, True))
         Assert.Equal("KEY", Row("KEYIN1.D").Cells("K2001").Value)
         Assert.Equal("KEYIN1.D", Row("KEYIN1.D").Cells("PcdId").Value)
