@@ -747,10 +747,9 @@ Module modWeldetroExport
 
         If (charData.GetPropertyValue(sKey) IsNot Nothing) And (MyWeldetroDataList.KeyFieldSettings.Search(sKey).Status = True) Then
 
-            ' Unlike the two other writers, a predefined key with a blank catalog is written with
-            ' its whole stored value, not just the first option. Only a missing catalog takes the
-            ' first option.
-            If (MyWeldetroDataList.KeyFieldSettings.Search(sKey).PredefinedValue = True And MyWeldetroDataList.KeyFieldSettings.Search(sKey).Catalog Is Nothing) Then
+            ' As in the two other writers, a predefined key with a missing or blank catalog is
+            ' written with the first option only.
+            If (MyWeldetroDataList.KeyFieldSettings.Search(sKey).PredefinedValue = True And (MyWeldetroDataList.KeyFieldSettings.Search(sKey).Catalog Is Nothing OrElse MyWeldetroDataList.KeyFieldSettings.Search(sKey).Catalog.Trim() = "")) Then
                 'INSERT A NEW CATALOG - Take the first only
                 sDummy = charData.GetPropertyValue(sKey).Split("|")(0).Trim()
             Else

@@ -4,7 +4,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The rules the export rests on: the file name, the split by file number, the check of each key
-''' by its field type, and the append to an existing .dfq.
+''' by its field type, the value of a predefined key, and the append to an existing .dfq.
 ''' </summary>
 Public Class RuleTests
     Inherits Runtime
@@ -81,6 +81,20 @@ Public Class RuleTests
         Assert.Contains("K2002/2 Diameter", written)
         Assert.Equal(5, written.Count(Function(l) l.StartsWith("K0004/")))
         Assert.DoesNotContain(written, Function(l) l.StartsWith("K2001/"))
+    End Sub
+
+    <Fact>
+    Public Sub APredefinedKeyWithABlankCatalogExportsTheChosenValueBeforeTheBar()
+        ' The configurator writes a predefined key with <Catalog />; 007 stores "value | description".
+        ChangeData(Sub(d)
+                       d.KeyFieldSettings.Add(New classKeyField("K0015", "", "", "K0015", "I3", False, "3", "UI_1", True, True))
+                       For Each charData As classCharacteristicData In d.CharacteristicsData
+                           charData.K0015 = "3 | Capability study"
+                       Next
+                   End Sub)
+        ExportOnce("Type1")
+
+        Assert.Equal({"K0015/1 3", "K0015/2 3", "K0015/3 3", "K0015/4 3", "K0015/5 3", "K0015/0 3"}, Lines("Part1.dfq").Where(Function(l) l.StartsWith("K0015/")).ToArray())
     End Sub
 
     <Fact>
