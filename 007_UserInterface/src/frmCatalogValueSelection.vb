@@ -372,7 +372,9 @@ Partial Public Class frmCatalogValueSelection
     Private Sub dgvCatalogValues1_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvCatalogValues1.SelectionChanged
         Dim PPNumber As Integer
 
-        If gSelectedCatalog = "K4240" Then
+        ' The toolkit also reports a change while no row is selected (between two clicked rows);
+        ' then nothing is saved or filled.
+        If gSelectedCatalog = "K4240" AndAlso dgvCatalogValues1.SelectedRows.Count > 0 Then
             Me.Cursor = Cursors.WaitCursor
 
             ' Order matters. The checks still belong to the previously selected row, so they are

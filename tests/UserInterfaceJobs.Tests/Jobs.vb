@@ -64,6 +64,30 @@ Public Class Jobs
     End Sub
 
     <Fact>
+    Public Sub ProcessParameterValuesOfTwoParametersAreChosenByClickingEachParameterRow()
+        File.AppendAllLines(Path.Combine(Path.GetDirectoryName(DataFile), "catalog.dfd"),
+                            {"K4242/2 Humidity", "K4249/2 2", "K4249/2 3", "K4245/1 20 C", "K4245/2 40 %", "K4245/3 60 %"})
+        SelectPartProgram()
+        WhenShown(Of UserInterface.frmCatalogValueSelection)(
+            Sub(c)
+                Dim parameters As DataGridView = Ctl(Of DataGridView)(c, "dgvCatalogValues1")
+                Dim values As DataGridView = Ctl(Of DataGridView)(c, "dgvProcessParameterValue")
+                For Each row As DataGridViewRow In parameters.Rows
+                    ' a click on the row: the toolkit clears the selection before it selects the row
+                    Dim cell As Drawing.Rectangle = parameters.GetCellDisplayRectangle(1, row.Index, False)
+                    Dim press As New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0)
+                    Invoke(parameters, "OnMouseDown", press)
+                    Invoke(parameters, "OnMouseUp", press)
+                    values.Rows(values.Rows.Count - 1).Cells("colSelect").Value = True
+                Next
+                Click(c, "btnOK")
+            End Sub)
+        RunJob(Sub() Invoke(Main, "dgvKeySettings_CellClick", Grid, New DataGridViewCellEventArgs(4, KeyRow(Grid, "K0062").Index)))
+        Assert.Empty(Messages)
+        Assert.Equal("[1 1,2 3]", KeyRow(Grid, "K0062").Cells(2).Value)
+    End Sub
+
+    <Fact>
     Public Sub CatalogSelectionFromThePartProgramDialogReachesItsGrid()
         SelectPartProgram() ' imports the catalogs
         Dim chosen As String = Nothing
