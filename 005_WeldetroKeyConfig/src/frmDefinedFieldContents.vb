@@ -4,6 +4,9 @@ Public Class frmDefinedFieldContents
 
     Private myValueCollection As PcdWeldetro_ObjectLibrary.CollectionDefinedFieldContents = New PcdWeldetro_ObjectLibrary.CollectionDefinedFieldContents
     Private myValueLists As New PcdWeldetro_ObjectLibrary.colDefinedFieldContents
+    ' The list of myValueLists that the grid shows; the grid's rows go back into it on a key
+    ' change and before saving.
+    Private myShownValues As PcdWeldetro_ObjectLibrary.CollectionDefinedFieldContents
 
     Private Sub frmDefinedFieldContents_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' This runs on both OK and Cancel, so the main form always comes back.
@@ -79,10 +82,15 @@ Public Class frmDefinedFieldContents
 
         strKey = strKey.Substring(0, 5)
 
-        ' The list entry at a given index belongs to the key at the same index in listKeys, so the
-        ' grid edits the in-memory list directly. Nothing reaches disk until OK, so Cancel
-        ' discards edits.
-        Me.CollectionDefinedFieldContentsBindingSource.DataSource = Me.myValueLists.Item(Me.listKeys.SelectedIndex)
+        ' The list entry at a given index belongs to the key at the same index in listKeys. The
+        ' grid is filled from it, and the rows of the key shown before go back into that key's
+        ' list. Nothing reaches disk until OK, so Cancel discards edits.
+        CopyGridToShownValues()
+        myShownValues = Me.myValueLists.Item(Me.listKeys.SelectedIndex)
+        Me.dgvPredefinedValues.Rows.Clear()
+        For Each myValue As PcdWeldetro_ObjectLibrary.classDefinedFieldContent In myShownValues
+            Me.dgvPredefinedValues.Rows.Add(myValue.Description, myValue.Value)
+        Next
 
         ' This fixed-key list is repeated in RemoveToolStripMenuItem_Click, and both must stay in
         ' sync. Option Compare Text makes these comparisons case-insensitive.
@@ -123,6 +131,7 @@ Public Class frmDefinedFieldContents
         Dim mKey As String
 
         Me.Cursor = Cursors.WaitCursor
+        CopyGridToShownValues()
 
         For i As Integer = 0 To Me.listKeys.Items.Count - 1
             mKey = CStr(Me.listKeys.Items(i))
@@ -143,9 +152,19 @@ Public Class frmDefinedFieldContents
 
     End Sub
 
+    Private Sub CopyGridToShownValues()
+        If myShownValues Is Nothing Then Exit Sub
+        myShownValues.Clear()
+        For Each row As DataGridViewRow In Me.dgvPredefinedValues.Rows
+            If Not row.IsNewRow Then myShownValues.Add(New PcdWeldetro_ObjectLibrary.classDefinedFieldContent With {.Value = CStr(row.Cells("colValue").Value), .Description = CStr(row.Cells("colDescription").Value)})
+        Next
+    End Sub
+
     Private Sub SetupDataGridPredefinedValues()
 
         With Me.dgvPredefinedValues
+            ' The grid is filled row by row from the chosen key's list, not bound to it.
+            .DataSource = Nothing
             ' The value column is shown first, although the designer adds Description first.
             .Columns("colValue").DisplayIndex = 0
             .Columns("colDescription").DisplayIndex = 1
