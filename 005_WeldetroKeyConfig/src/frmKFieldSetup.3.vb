@@ -272,7 +272,10 @@ Partial Public Class frmKFieldSetup
     End Sub
     Private Sub SaveAs()
         Me.Cursor = Cursors.WaitCursor
+        ' Commits the cell being edited, so its value reaches SaveDataGrid.
+        dgvKFieldList.EndEdit()
         ' A file is not written while an active field has no source.
+        VerifyDataGrid(gMyKeyList)
         If CheckForErrorInColWhereFrom() Then
             MessageBox.Show(gRM.GetString("sOperatorMessage2"), My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Cursor = Cursors.Default

@@ -344,14 +344,13 @@ Partial Public Class frmKFieldSetup
 
         ' Test if column "WhereFrom" contains empty fields and report if there is any
         For Each myRow As DataGridViewRow In dgvKFieldList.Rows
-            ' Rows and list items are matched by index, so the grid must hold the same entries in
-            ' the same order as myKeyList. The check reads the stored list, not the cells being
-            ' edited.
-            colStatus = myKeyList.Item(myRow.Index).Status
+            ' The check reads the row's own Status and WhereFrom cells, so edits not yet copied
+            ' into myKeyList count.
+            colStatus = CBool(myRow.Cells("colStatus").FormattedValue)
             Try
                 ' And evaluates both sides. An active field with an empty WhereFrom gets the
                 ' mandatory-field error, and every other row has its error cleared.
-                If colStatus = True And myKeyList.Item(myRow.Index).WhereFrom = "" Then
+                If colStatus = True And CStr(myRow.Cells("colWhereFrom").FormattedValue) = "" Then
                     ' Column names are looked up without regard to case, so "colWherefrom" reaches
                     ' colWhereFrom.
                     myRow.Cells("colWherefrom").ErrorText = gRM.GetString("sMandatoryField")

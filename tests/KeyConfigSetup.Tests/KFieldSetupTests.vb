@@ -51,6 +51,37 @@ Public Class KFieldSetupTests
     End Sub
 
     <Fact>
+    Public Sub SaveIsRefusedWhileARowTickedActiveHasNoWhereFromAndTakesItOnceFilled()
+        Dim messages As New List(Of String)
+        Dim boxes As New Timer With {.Interval = 50, .Enabled = True}
+        AddHandler boxes.Tick, Sub()
+                                   For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(w) w.GetType().Name = "MessageBoxForm" AndAlso w.Visible).ToList()
+                                       messages.Add(CStr(Member(box, "msgbox_text")))
+                                       box.DialogResult = DialogResult.OK
+                                   Next
+                               End Sub
+        Dim file As String = DataPath("Settings/Mine.qdascfg.xml")
+        Dim keys As CollectionKeyFields = CType(Member(NewConfiguration(), "supportedKeyFieldList"), CollectionKeyFields)
+        keys.Search("K1005").Status = False
+        keys.Search("K1005").WhereFrom = ""
+        keys.XMLSerializeKeyFields(file)
+        Settings.strLastWeldetroConfigFileName = "Mine.qdascfg.xml"
+        Dim f As frmKFieldSetup = NewConfiguration()
+
+        Row(f, "K1005").Cells("colStatus").Value = True
+        Control(Of ToolStripMenuItem)(f, "menuSave").PerformClick()
+        Assert.Equal({CStr(GetGlobal("gRM").GetString("sOperatorMessage2"))}, messages)
+        Assert.False(CollectionKeyFields.XmlDeserializeKeyFields(file).Search("K1005").Status)
+
+        Row(f, "K1005").Cells("colWhereFrom").Value = "WELDETRO_CFG"
+        Control(Of ToolStripMenuItem)(f, "menuSave").PerformClick()
+        boxes.Dispose()
+        Assert.Single(messages)
+        Assert.True(CollectionKeyFields.XmlDeserializeKeyFields(file).Search("K1005").Status)
+        Assert.Equal("WELDETRO_CFG", CollectionKeyFields.XmlDeserializeKeyFields(file).Search("K1005").WhereFrom)
+    End Sub
+
+    <Fact>
     Public Sub WhereFromChoicesFollowTheKey()
         Dim f As frmKFieldSetup = NewConfiguration()
         Dim items = Function(key As String) CType(Row(f, key).Cells("colWhereFrom"), DataGridViewComboBoxCell).Items.Cast(Of String)()
