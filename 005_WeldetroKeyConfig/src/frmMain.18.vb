@@ -127,6 +127,7 @@ Partial Public Class frmMain
             Me.ToolStripMain.Visible = False		' Toolbar should not be visible
         Else							' Otherwise, 
             Me.menuToolbar.Checked = True			' The button should be checked
+            Me.ToolStripContainer1.TopToolStripPanel.Visible = True	' Mono hides the panel with its only toolbar
             Me.ToolStripMain.Visible = True		' And the toolbar should be visible
         End If
     End Sub

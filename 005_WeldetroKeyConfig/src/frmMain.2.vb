@@ -521,6 +521,7 @@ Partial Public Class frmMain
                 FileHistoryManager.InsertFileToRecentList(OpenFileDlg.FileName)
                 UpdateStatusMessage(gRM.GetString("sFileOpened"))
                 actionStatus = ActionStatusEnum.FileOpened
+                UpdateWindowsTitle()
             Else
                 MessageBox.Show(OpenFileDlg.FileName + " " + gRM.GetString("sFailedToLoadWeldetroDataFile"), My.Application.Info.ProductName, _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -79,6 +79,7 @@ Partial Public Class frmMain
                 FileHistoryManager.InsertFileToRecentList(pcxFileName1)
                 UpdateStatusMessage(gRM.GetString("sFileOpened"))
                 actionStatus = ActionStatusEnum.FileOpened
+                UpdateWindowsTitle()
 
             Else
                 MessageBox.Show(pcxFileName1 & " " & gRM.GetString("sFailedToLoadWeldetroDataFile"), My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -34,6 +34,7 @@ Public Class DataFileTests
         Assert.Equal("Bore Y", Row("DIM1.Y").Cells("K2002").Value)
         Assert.Equal("SN-0001", PartValue("K1001"))
         Assert.Equal(WeldetroKeyConfig.ActionStatusEnum.FileOpened, Member(Main, "actionStatus"))
+        Assert.EndsWith("[" & DataFile & "]", Main.Text)
     End Sub
 
     <Fact>
@@ -65,6 +66,7 @@ Public Class DataFileTests
         Assert.Equal("BRACKET.WeldetroData.xml", Offered)
         Assert.Equal(4, Characteristics.Rows.Count)
         Assert.Equal(WeldetroKeyConfig.ActionStatusEnum.FileOpened, Member(Main, "actionStatus"))
+        Assert.EndsWith("[" & DataFile & "]", Main.Text)
     End Sub
 
     <Fact>
