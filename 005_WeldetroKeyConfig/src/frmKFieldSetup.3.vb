@@ -275,7 +275,7 @@ Partial Public Class frmKFieldSetup
         ' Commits the cell being edited, so its value reaches SaveDataGrid.
         dgvKFieldList.EndEdit()
         ' A file is not written while an active field has no source.
-        VerifyDataGrid(gMyKeyList)
+        VerifyDataGrid()
         If CheckForErrorInColWhereFrom() Then
             MessageBox.Show(gRM.GetString("sOperatorMessage2"), My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Cursor = Cursors.Default
@@ -382,7 +382,7 @@ Partial Public Class frmKFieldSetup
 
             If Not gMyKeyList Is Nothing And gMyKeyList.Count > 0 Then
                 FillDataGrid(gMyKeyList)
-                VerifyDataGrid(gMyKeyList)
+                VerifyDataGrid()
                 MarkCustomValuesForMaxLength()
                 Me.Text = myDialogTitle & " -" & FileName
                 ' Only a non-empty list clears the dirty flag, which makes a freshly opened file
@@ -407,7 +407,7 @@ Partial Public Class frmKFieldSetup
         UpdateStatusMessage(gRM.GetString("sCreatingNewKFieldSettings") & "...")
         If Not gMyKeyList Is Nothing And gMyKeyList.Count > 0 Then
             FillDataGrid(gMyKeyList)
-            VerifyDataGrid(gMyKeyList)
+            VerifyDataGrid()
             MarkCustomValuesForMaxLength()
             Me.Text = myDialogTitle
             ' A new configuration counts as unsaved, and the empty file name sends the next Save

@@ -237,7 +237,7 @@ Partial Public Class frmKFieldSetup
         UpdateStatusMessage(gRM.GetString("sSavingKFieldSettings") + "...")
 
         ' Test fields if required fields are filled before saving ...
-        VerifyDataGrid(gMyKeyList)
+        VerifyDataGrid()
         ' This runs after VerifyDataGrid has set or cleared the WhereFrom error texts, so the
         ' order of these two steps matters.
         If (CheckForErrorInColWhereFrom()) Then
@@ -338,14 +338,14 @@ Partial Public Class frmKFieldSetup
     ''' <summary>
     ''' This Sub will be called before save the file. It checks all required fields within the DataGrid
     ''' </summary>
-    Private Sub VerifyDataGrid(ByVal myKeyList As CollectionKeyFields)
+    Private Sub VerifyDataGrid()
         ' This local hides the colStatus column field within this method.
         Dim colStatus As Boolean
 
         ' Test if column "WhereFrom" contains empty fields and report if there is any
         For Each myRow As DataGridViewRow In dgvKFieldList.Rows
             ' The check reads the row's own Status and WhereFrom cells, so edits not yet copied
-            ' into myKeyList count.
+            ' into gMyKeyList count.
             colStatus = CBool(myRow.Cells("colStatus").FormattedValue)
             Try
                 ' And evaluates both sides. An active field with an empty WhereFrom gets the

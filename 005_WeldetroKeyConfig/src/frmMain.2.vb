@@ -456,7 +456,6 @@ Partial Public Class frmMain
             gWeldetroDataFileName = FileName
             OpenFile = True
             SetupContextMenus()
-            UpdateWindowsTitle()
             EnableControls()
             'Message when K2001 is duplicated--->PCDMIS622-28
             If (Not VerifyDuplicationsForK2001()) Then
