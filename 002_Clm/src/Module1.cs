@@ -856,11 +856,13 @@ internal unsafe partial class Module1
         // Null input gives null, not a quoted empty pattern.
         if (pattern != null)
         {
+            // Backslashes are doubled first, so the escapes added below stay single, and single
+            // quotes are doubled, so they cannot close the literal.
             // Order matters: literal '_' and '%' are escaped before '*' and '?' are turned into
             // '%' and '_'. If the order were reversed, the wildcards just produced would be
             // escaped too. For example, "a_b*" becomes 'a\_b%'. Trim runs after the replacements,
             // so only the outer spaces are removed, and the result is wrapped in single quotes.
-            result = string.Format("'{0}'", pattern.Replace("_", "\\_").Replace("%", "\\%").Replace("*", "%").Replace("?", "_").Trim());
+            result = string.Format("'{0}'", pattern.Replace("\\", "\\\\").Replace("'", "''").Replace("_", "\\_").Replace("%", "\\%").Replace("*", "%").Replace("?", "_").Trim());
         }
         else
         {
