@@ -232,16 +232,28 @@ Partial Public Class frmKFieldSetup
     ''' Verifies WhereFrom, rebuilds gMyKeyList from the grid, writes it as XML and remembers the
     ''' file name. It stops early with a message if WhereFrom errors exist.
     ''' </summary>
-    Private Sub SaveDataGrid()
-        Me.Cursor = Cursors.WaitCursor
-        UpdateStatusMessage(gRM.GetString("sSavingKFieldSettings") + "...")
-
-        ' Test fields if required fields are filled before saving ...
+    ''' <summary>
+    ''' Commits the cell being edited, marks the active rows without a WhereFrom and, if there is
+    ''' one, says so. Returns True while an active row has no WhereFrom.
+    ''' </summary>
+    Private Function IsWhereFromMissing() As Boolean
+        dgvKFieldList.EndEdit()
         VerifyDataGrid()
         ' This runs after VerifyDataGrid has set or cleared the WhereFrom error texts, so the
         ' order of these two steps matters.
         If (CheckForErrorInColWhereFrom()) Then
             MessageBox.Show(gRM.GetString("sOperatorMessage2"), My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return True
+        End If
+        Return False
+    End Function
+
+    Private Sub SaveDataGrid()
+        Me.Cursor = Cursors.WaitCursor
+        UpdateStatusMessage(gRM.GetString("sSavingKFieldSettings") + "...")
+
+        ' Test fields if required fields are filled before saving ...
+        If IsWhereFromMissing() Then
             Me.Cursor = Cursors.Default
             Exit Sub
         End If

@@ -265,19 +265,13 @@ Partial Public Class frmKFieldSetup
         If myXMLFileName = "" Then
             SaveAs()
         Else
-            ' Commits the cell being edited, so its value reaches SaveDataGrid.
-            dgvKFieldList.EndEdit()
             SaveDataGrid()
         End If
     End Sub
     Private Sub SaveAs()
         Me.Cursor = Cursors.WaitCursor
-        ' Commits the cell being edited, so its value reaches SaveDataGrid.
-        dgvKFieldList.EndEdit()
         ' A file is not written while an active field has no source.
-        VerifyDataGrid()
-        If CheckForErrorInColWhereFrom() Then
-            MessageBox.Show(gRM.GetString("sOperatorMessage2"), My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        If IsWhereFromMissing() Then
             Me.Cursor = Cursors.Default
             Exit Sub
         End If
