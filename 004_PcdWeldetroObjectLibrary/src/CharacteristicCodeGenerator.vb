@@ -80,7 +80,7 @@ Public Class CharacteristicCodeGenerator
             ' apart.
             Case "__" 'Empty characteristic type
             Case Else
-                If Not CharacteristicTypeEnum.TryParse(CharTypeString, CharacteristicType) Then
+                If Not [Enum].IsDefined(GetType(CharacteristicTypeEnum), CharTypeString) OrElse Not CharacteristicTypeEnum.TryParse(CharTypeString, CharacteristicType) Then
                     CharacteristicType = -1 'Invalid characteristic type
                 End If
         End Select
