@@ -79,8 +79,8 @@ Option Infer Off
     End Sub
 
     ''' <summary>
-    ''' String.CompareTo is culture-sensitive and ignores Option Compare Text. Any exception during
-    ''' the comparison, such as from a Nothing PcdId, gives -1.
+    ''' String.Compare is culture-sensitive and ignores Option Compare Text. A Nothing PcdId or UID
+    ''' sorts first. Any other exception during the comparison gives -1.
     ''' </summary>
     Private Function DimensionValueComparisor(
         ByVal x As classCharacteristicData,
@@ -89,9 +89,9 @@ Option Infer Off
         Try
             Select Case mySortFor
                 Case EnumDimensionValuesSortFor.PcdId
-                    DimensionValueComparisor = x.PcdId.CompareTo(y.PcdId)
+                    DimensionValueComparisor = String.Compare(x.PcdId, y.PcdId)
                 Case EnumDimensionValuesSortFor.UID
-                    DimensionValueComparisor = x.UID.CompareTo(y.UID)
+                    DimensionValueComparisor = String.Compare(x.UID, y.UID)
             End Select
         Catch ex As Exception
             DimensionValueComparisor = -1
@@ -371,7 +371,7 @@ Option Infer Off
     ''' <summary>
     ''' Rebuilds the list file by file, from 1 to NumberOfFiles, and within each file by OrderInFile
     ''' from 1 to its count. This expects file numbers "1" to "n" and unbroken orders. Items that no
-    ''' such pair reaches are dropped by Clear, and a gap in the orders adds Nothing.
+    ''' such pair reaches are appended after the files, and a gap in the orders is skipped.
     ''' </summary>
     Public Sub SortAllItems()
 
@@ -388,11 +388,20 @@ Option Infer Off
                 characteristicsNumber = GetCharacteristicDataNumber(ii)
                 For j As Integer = 1 To characteristicsNumber
                     Dim myCharData As classCharacteristicData = SearchItem(CStr(ii), j)
-                    myTempColl.Add(myCharData)
+                    If myCharData IsNot Nothing Then myTempColl.Add(myCharData)
                 Next
 
                 myCharacteristicsList.Add(myTempColl)
             Next
+            Dim myRestColl As New CollectionCharacteristicsData
+            For Each myRestData As classCharacteristicData In Me
+                Dim isPlaced As Boolean = False
+                For kk As Integer = 0 To myCharacteristicsList.Count - 1
+                    If CType(myCharacteristicsList(kk), CollectionCharacteristicsData).Contains(myRestData) Then isPlaced = True
+                Next
+                If Not isPlaced Then myRestColl.Add(myRestData)
+            Next
+            myCharacteristicsList.Add(myRestColl)
             ' All groups are collected before Clear because SearchItem reads from this list.
             Me.Clear()
             For k As Integer = 0 To myCharacteristicsList.Count - 1
