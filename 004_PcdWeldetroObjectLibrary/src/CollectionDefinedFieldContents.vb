@@ -60,8 +60,8 @@ Public Class CollectionDefinedFieldContents
     End Sub
 
     ''' <summary>
-    ''' String.CompareTo is culture-sensitive and ignores Option Compare Text. Any exception, such
-    ''' as from a Nothing Value, gives -1.
+    ''' String.Compare is culture-sensitive and ignores Option Compare Text. A Nothing Value sorts
+    ''' first. Any exception gives -1.
     ''' </summary>
     Private Function DefinedFieldContentComparisor(
         ByVal x As classDefinedFieldContent,
@@ -70,9 +70,9 @@ Public Class CollectionDefinedFieldContents
         Try
             Select Case mySortFor
                 Case EnumDefinedFieldContentsSortFor.VALUE
-                    Return x.Value.CompareTo(y.Value)
+                    Return String.Compare(x.Value, y.Value)
                 Case EnumDefinedFieldContentsSortFor.DESCRIPTION
-                    Return x.Description.CompareTo(y.Description)
+                    Return String.Compare(x.Description, y.Description)
             End Select
         Catch ex As Exception
             Return -1
@@ -105,10 +105,13 @@ Public Class CollectionDefinedFieldContents
             Dim objectStreamWriter As IO.StreamWriter
             Dim x2 As New Xml.Serialization.XmlSerializer(GetType(CollectionDefinedFieldContents))
             objectStreamWriter = New IO.StreamWriter(FileName)
-            x2.Serialize(objectStreamWriter, Me)
+            Try
+                x2.Serialize(objectStreamWriter, Me)
 
-            objectStreamWriter.Flush()
-            objectStreamWriter.Close()
+                objectStreamWriter.Flush()
+            Finally
+                objectStreamWriter.Close()
+            End Try
             objectStreamWriter = Nothing
 
         Catch ex As Exception
@@ -127,9 +130,11 @@ Public Class CollectionDefinedFieldContents
             Dim temp As Object
             Dim x2 As New Xml.Serialization.XmlSerializer(GetType(CollectionDefinedFieldContents))
             Dim objectStreamReader As New IO.StreamReader(FileName)
-            temp = x2.Deserialize(objectStreamReader)
-
-            objectStreamReader.Dispose()
+            Try
+                temp = x2.Deserialize(objectStreamReader)
+            Finally
+                objectStreamReader.Dispose()
+            End Try
             objectStreamReader.Close()
             objectStreamReader = Nothing
             x2 = Nothing
