@@ -118,10 +118,11 @@ ByVal y As classStudy) As Integer
         Dim xs As New Xml.Serialization.XmlSerializer(GetType(CollectionStudies))
         ' StreamWriter overwrites an existing file. XmlSerializer writes only public members, so
         ' the sort mode is not saved.
-        Dim Writer As New System.IO.StreamWriter(FileName)
-        xs.Serialize(Writer, Me)
-        Writer.Flush()
-        Writer.Close()
+        Using Writer As New System.IO.StreamWriter(FileName)
+            xs.Serialize(Writer, Me)
+            Writer.Flush()
+            Writer.Close()
+        End Using
     End Sub
     ''' <summary>
     ''' XmlDeserialize
@@ -131,9 +132,12 @@ ByVal y As classStudy) As Integer
             Dim Out As Object
             Dim xs As New Xml.Serialization.XmlSerializer(GetType(CollectionStudies))
             Dim Reader As New Global.System.IO.StreamReader(FileName)
-            Out = xs.Deserialize(Reader)
+            Try
+                Out = xs.Deserialize(Reader)
+            Finally
+                Reader.Dispose()
+            End Try
             xs = Nothing
-            Reader.Dispose()
             Reader.Close()
             Reader = Nothing
             Return CType(Out, CollectionStudies)
