@@ -38,11 +38,11 @@ Public Class RegistryManager
     ''' </remarks>
     Public Shared Function InitializeRegistryKey() As Boolean
 
+        Dim myRegistryKey As RegistryKey = Nothing
         Try
             ' Registry
 
             Dim MyVersion As String = String.Format("{0}.{1}", My.Application.Info.Version.Major, My.Application.Info.Version.Minor)
-            Dim myRegistryKey As RegistryKey
             ' Opened writable because CultureString may be written below. OpenSubKey returns
             ' Nothing when the key is absent.
             myRegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Hexagon\PC-DMIS Q-DAS\" & MyVersion & "\Options", True)
@@ -87,6 +87,10 @@ Public Class RegistryManager
             Dim ErrorMessage As String = ex.Message
 #End If
             Return False
+        Finally
+            If myRegistryKey IsNot Nothing Then
+                myRegistryKey.Close()
+            End If
         End Try
 
     End Function
