@@ -359,6 +359,8 @@ Public Class classStudy
                 Return "PreRunTest5Parts"
             Case EnumStudyTypes.ProcessCapability
                 Return "ProcessCapability"
+            Case EnumStudyTypes.SpecialStudy
+                Return "SpecialStudy"
             Case EnumStudyTypes.SpecialCheck
                 Return "SpecialCheck"
             Case EnumStudyTypes.Stability
