@@ -102,9 +102,12 @@ Public Class classStudyKeySettings
         ' and reach the caller.
         Dim writer As New StreamWriter(FileName)
 
-        xmlser.Serialize(writer, Me)
-        writer.Flush()
-        writer.Close()
+        Try
+            xmlser.Serialize(writer, Me)
+            writer.Flush()
+        Finally
+            writer.Close()
+        End Try
         writer = Nothing
 
     End Sub
@@ -123,9 +126,13 @@ Public Class classStudyKeySettings
             Dim xmlSer As New XmlSerializer(GetType(classStudyKeySettings))
 
             Dim reader As New StreamReader(FileName)
-            Dim tmpObj As Object = xmlSer.Deserialize(reader)
+            Dim tmpObj As Object = Nothing
+            Try
+                tmpObj = xmlSer.Deserialize(reader)
+            Finally
+                reader.Dispose()
+            End Try
             xmlSer = Nothing
-            reader.Dispose()
             reader.Close()
             reader = Nothing
 
