@@ -132,10 +132,13 @@ Option Compare Text
         Dim objStreamWriter As System.IO.StreamWriter = _
           New System.IO.StreamWriter(FileName)
 
-        x.Serialize(objStreamWriter, Me)
-        ' The writer buffers text, so the file is only complete once it is flushed and closed.
-        objStreamWriter.Flush()
-        objStreamWriter.Close()
+        Try
+            x.Serialize(objStreamWriter, Me)
+            ' The writer buffers text, so the file is only complete once it is flushed and closed.
+            objStreamWriter.Flush()
+        Finally
+            objStreamWriter.Close()
+        End Try
 
         objStreamWriter = Nothing
     End Sub
@@ -148,9 +151,13 @@ Option Compare Text
             Dim x As System.Xml.Serialization.XmlSerializer = _
                       New System.Xml.Serialization.XmlSerializer(GetType(classWeldetroData))
             Dim objStreamReader As New IO.StreamReader(FileName)
-            Dim obj As Object = x.Deserialize(objStreamReader)
+            Dim obj As Object = Nothing
+            Try
+                obj = x.Deserialize(objStreamReader)
+            Finally
+                objStreamReader.Dispose()
+            End Try
             x = Nothing
-            objStreamReader.Dispose()
             objStreamReader.Close()
             objStreamReader = Nothing
 
