@@ -241,9 +241,12 @@ Option Compare Text
             Dim objStreamWriter As System.IO.StreamWriter = _
               New System.IO.StreamWriter(FileName)
 
-            x.Serialize(objStreamWriter, Me)
-            objStreamWriter.Flush()
-            objStreamWriter.Close()
+            Try
+                x.Serialize(objStreamWriter, Me)
+                objStreamWriter.Flush()
+            Finally
+                objStreamWriter.Close()
+            End Try
 
             objStreamWriter = Nothing
 
@@ -257,8 +260,12 @@ Option Compare Text
             Dim x As System.Xml.Serialization.XmlSerializer = _
                       New System.Xml.Serialization.XmlSerializer(GetType(classWeldetroInterfaceSettings))
             Dim objStreamReader As New IO.StreamReader(FileName)
-            Dim obj As Object = x.Deserialize(objStreamReader)
-            objStreamReader.Close()
+            Dim obj As Object = Nothing
+            Try
+                obj = x.Deserialize(objStreamReader)
+            Finally
+                objStreamReader.Close()
+            End Try
             x = Nothing
             objStreamReader = Nothing
             Return CType(obj, classWeldetroInterfaceSettings)
