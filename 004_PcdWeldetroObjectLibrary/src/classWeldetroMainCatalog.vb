@@ -219,7 +219,7 @@ Public Class classWeldetroMainCatalog
                 ' Lines shorter than two characters, lines not starting with K4, and keys not
                 ' listed below are skipped. Option Compare Text makes the prefix and key
                 ' comparisons case-insensitive.
-                If LineReadString.Length >= 2 Then
+                If LineReadString IsNot Nothing AndAlso LineReadString.Length >= 2 Then
                     If LineReadString.Substring(0, 2) = "K4" Then
                         ' Every line starting with K4 must have a five-character key, one
                         ' separator character, the position number from index 6, then a space and

@@ -88,10 +88,9 @@ Public Class CatalogImportTests
     <Theory>
     <InlineData("K4000/0 Machines" & vbCrLf & "K4002/x M01")>
     <InlineData("K4000/0 Machines" & vbCrLf & "K4002/1")>
-    <InlineData("")>
     Public Sub RejectedFile_ThrowsAndLeavesTheFolderAlone(ByVal strCatalog As String)
-        ' A malformed K4 line (position not a number, no value) or an empty file stops the import
-        ' before any catalog file is written or deleted; modMain shows the exception's message.
+        ' A malformed K4 line (position not a number, no value) stops the import before any
+        ' catalog file is written or deleted; modMain shows the exception's message.
         Dim strDestination As String = Path.Combine(strTempFolder, "out")
         Directory.CreateDirectory(strDestination)
         File.WriteAllText(Path.Combine(strDestination, "K4000.WeldetroCatalog.xml"), "earlier")
@@ -100,6 +99,15 @@ Public Class CatalogImportTests
 
         Assert.Equal({"K4000.WeldetroCatalog.xml"}, Directory.GetFiles(strDestination).Select(Function(f) Path.GetFileName(f)).ToArray())
         Assert.Equal("earlier", File.ReadAllText(Path.Combine(strDestination, "K4000.WeldetroCatalog.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub EmptyFile_IsImportedLikeAFileWithoutCatalogLines()
+        Dim strDestination As String = Path.Combine(strTempFolder, "out")
+
+        Assert.True(Import("", strDestination))
+
+        Assert.Equal({"K4220.WeldetroCatalog.xml", "K4240.WeldetroCatalog.xml"}, Directory.GetFiles(strDestination).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
     End Sub
 
     <Fact>
