@@ -56,11 +56,14 @@ Public Class collectionKeyConfigFiles
             Dim objectStreamWriter As IO.StreamWriter
             Dim x2 As New Xml.Serialization.XmlSerializer(GetType(collectionKeyConfigFiles))
             objectStreamWriter = New IO.StreamWriter(FileName)
-            x2.Serialize(objectStreamWriter, Me)
+            Try
+                x2.Serialize(objectStreamWriter, Me)
 
 
-            objectStreamWriter.Flush()
-            objectStreamWriter.Close()
+                objectStreamWriter.Flush()
+            Finally
+                objectStreamWriter.Close()
+            End Try
             objectStreamWriter = Nothing
 
         Catch ex As Exception
@@ -79,9 +82,12 @@ Public Class collectionKeyConfigFiles
             Dim temp As collectionKeyConfigFiles
             Dim x2 As New Xml.Serialization.XmlSerializer(GetType(collectionKeyConfigFiles))
             Dim objectStreamReader As New IO.StreamReader(FileName)
-            temp = CType(x2.Deserialize(objectStreamReader), collectionKeyConfigFiles)
+            Try
+                temp = CType(x2.Deserialize(objectStreamReader), collectionKeyConfigFiles)
 
-            objectStreamReader.Dispose()
+            Finally
+                objectStreamReader.Dispose()
+            End Try
             objectStreamReader.Close()
             objectStreamReader = Nothing
             x2 = Nothing
