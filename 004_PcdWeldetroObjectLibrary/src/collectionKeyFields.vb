@@ -128,12 +128,13 @@ Public Class CollectionKeyFields
         Dim X2 As New Xml.Serialization.XmlSerializer(GetType(CollectionKeyFields))
 
         Try
-            Dim ObjectStreamWriter As New IO.StreamWriter(FileName)
-            X2.Serialize(ObjectStreamWriter, Me)
+            Using ObjectStreamWriter As New IO.StreamWriter(FileName)
+                X2.Serialize(ObjectStreamWriter, Me)
 
-            ObjectStreamWriter.Flush()
-            ObjectStreamWriter.Dispose()
-            ObjectStreamWriter.Close()
+                ObjectStreamWriter.Flush()
+                ObjectStreamWriter.Dispose()
+                ObjectStreamWriter.Close()
+            End Using
 
         Catch ex As Exception
             Return False
@@ -152,10 +153,13 @@ Public Class CollectionKeyFields
 
             Dim X2 As New Xml.Serialization.XmlSerializer(GetType(CollectionKeyFields))
             Dim ObjectStreamReader As New IO.StreamReader(FileName)
-            temp = CType(X2.Deserialize(ObjectStreamReader), CollectionKeyFields)
+            Try
+                temp = CType(X2.Deserialize(ObjectStreamReader), CollectionKeyFields)
+            Finally
+                ObjectStreamReader.Dispose()
+            End Try
             X2 = Nothing
 
-            ObjectStreamReader.Dispose()
             ObjectStreamReader.Close()
             ObjectStreamReader = Nothing
 
