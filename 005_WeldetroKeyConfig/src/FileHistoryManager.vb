@@ -62,6 +62,7 @@ Public Class FileHistoryManager
     ''' </summary>
     Public Shared Sub RemoveFileFromList(ByVal FileName As String)
         Dim FileList As ArrayList = ReadRecentFileToStringList(PcdWeldetro_ObjectLibrary.FileManager.GetSystemVisibleDataPath & "\TemporaryFiles\RecentFiles.history")
+        If FileList Is Nothing Then Exit Sub
         FileList.Remove(FileName)
         WriteStringListToRecentFiles(FileList)
     End Sub
