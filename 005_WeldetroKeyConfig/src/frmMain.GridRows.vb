@@ -237,8 +237,10 @@ Partial Public Class frmMain
             Cursor = Cursors.Default
             dgvCharacteristicsData.Cursor = Cursors.Default
             dgvPartData.Cursor = Cursors.Default
-            UpdateStatusMessage(gRM.GetString("sReady"))
+            gLogManager.Print("Filling dimension data into data grid failed: " & ex.ToString())
+            UpdateStatusMessage(ex.Message)
             UnlockMainWindow()
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
