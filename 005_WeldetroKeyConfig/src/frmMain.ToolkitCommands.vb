@@ -93,6 +93,7 @@ Partial Public Class frmMain
 
                 ElseIf (gPcdCmd.IsDimension) And (gPcdCmd.Type <> 1299) Then
                     gPcdDim = gPcdCmd.DimensionCommand
+                    iGrlOK = True
 
                     If (gPcdCmd.Type = 1000) Or (gPcdCmd.Type = 1200) Then
                         ' The header values are kept in globals and read by the following axis
