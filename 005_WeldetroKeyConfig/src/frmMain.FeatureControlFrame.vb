@@ -257,8 +257,8 @@ Partial Public Class frmMain
 
                         ' Half of the field-693 zone, centred on the nominal: a zone of 0.2 gives
                         ' LTol -0.1 and UTol 0.1.
-                        objCharacteristicsDataLine1.LTol = fctFormatDoubleAsString(-1 * fctStringToDouble(CStr(PcdCmd.GetFieldValue(CType(693, PCDLRN.ENUM_FIELD_TYPES), 1) / 2)), iParamAnzahlDefault)
-                        objCharacteristicsDataLine1.UTol = fctFormatDoubleAsString(fctStringToDouble(CStr(PcdCmd.GetFieldValue(CType(693, PCDLRN.ENUM_FIELD_TYPES), 1) / 2)), iParamAnzahlDefault)
+                        objCharacteristicsDataLine1.LTol = fctFormatDoubleAsString(-1 * fctStringToDouble(CStr(PcdCmd.GetFieldValue(CType(693, PCDLRN.ENUM_FIELD_TYPES), 1))) / 2, iParamAnzahlDefault)
+                        objCharacteristicsDataLine1.UTol = fctFormatDoubleAsString(fctStringToDouble(CStr(PcdCmd.GetFieldValue(CType(693, PCDLRN.ENUM_FIELD_TYPES), 1))) / 2, iParamAnzahlDefault)
 
                         ' Same half-zone rule as Line1: a zone of 0.2 gives -0.1 and 0.1.
                         objCharacteristicsDataLine1_Componly.LTol = fctFormatDoubleAsString((-1 * fctStringToDouble(CStr(PcdCmd.GetFieldValue(CType(693, PCDLRN.ENUM_FIELD_TYPES), 1))) / 2), iParamAnzahlDefault)
@@ -466,8 +466,8 @@ Partial Public Class frmMain
 
                                 ' Half of the second segment's field-772 zone: a zone of 0.1 gives
                                 ' -0.05 and 0.05.
-                                objCharacteristicsDataSeg2Line1.LTol = fctFormatDoubleAsString(-1 * fctStringToDouble(CStr(PcdCmd.GetFieldValue(CType(772, PCDLRN.ENUM_FIELD_TYPES), 1) / 2)), iParamAnzahlDefault)
-                                objCharacteristicsDataSeg2Line1.UTol = fctFormatDoubleAsString(fctStringToDouble(CStr(PcdCmd.GetFieldValue(CType(772, PCDLRN.ENUM_FIELD_TYPES), 1) / 2)), iParamAnzahlDefault)
+                                objCharacteristicsDataSeg2Line1.LTol = fctFormatDoubleAsString(-1 * fctStringToDouble(CStr(PcdCmd.GetFieldValue(CType(772, PCDLRN.ENUM_FIELD_TYPES), 1))) / 2, iParamAnzahlDefault)
+                                objCharacteristicsDataSeg2Line1.UTol = fctFormatDoubleAsString(fctStringToDouble(CStr(PcdCmd.GetFieldValue(CType(772, PCDLRN.ENUM_FIELD_TYPES), 1))) / 2, iParamAnzahlDefault)
 
                                 objCharacteristicsDataSeg2Line1_Componly.LTol = fctFormatDoubleAsString((-1 * fctStringToDouble(CStr(PcdCmd.GetFieldValue(CType(772, PCDLRN.ENUM_FIELD_TYPES), 1))) / 2), iParamAnzahlDefault)
                                 objCharacteristicsDataSeg2Line1_Componly.UTol = fctFormatDoubleAsString(fctStringToDouble(CStr(PcdCmd.GetFieldValue(CType(772, PCDLRN.ENUM_FIELD_TYPES), 1))) / 2, iParamAnzahlDefault)
