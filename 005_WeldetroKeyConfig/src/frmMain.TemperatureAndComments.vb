@@ -32,7 +32,7 @@ Partial Public Class frmMain
             Dim strSplit As String() = strEach.Trim.Split("/")
             Dim strFirst As Object = strSplit(0).Trim.ToUpper
             If (strFirst = PcdID.ToUpper) Then
-                ParseCommentStringForK2002 = strSplit(1).Trim
+                If (strSplit.Length > 1) Then ParseCommentStringForK2002 = strSplit(1).Trim
                 Exit For
             End If
         Next
@@ -60,6 +60,7 @@ Partial Public Class frmMain
         If (Not (regKey Is Nothing)) Then
             ' A missing value defaults to 1 (Celsius); any other value means not Celsius.
             intTempCompCelsius = regKey.GetValue("TempCompCelsius", 1)
+            regKey.Close()
         End If
         Return (intTempCompCelsius = 1)
     End Function
