@@ -78,6 +78,8 @@ Partial Public Class frmMain
                 ' count ends the read with Nothing.
                 MyProgressBar.Maximum = gPcdCmds.Count
             Catch
+                MyProgressBar.Visible = False
+                UnlockMainWindow()
                 returnCharList = Nothing
                 Return returnCharList
             End Try
@@ -601,7 +603,7 @@ Partial Public Class frmMain
                             If sCommentString = "" Then
                                 Exit Do
                             Else
-                                LastCommentString = fctCleanString(sCommentString)
+                                LastCommentString = If(intCommentLineCounter = 1, "", LastCommentString & ",") & fctCleanString(sCommentString)
                             End If
                         Loop
 

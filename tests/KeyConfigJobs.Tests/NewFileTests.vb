@@ -37,10 +37,10 @@ Public Class NewFileTests
         Assert.False(CBool(Member(Main, "IsFileDirty")))
     End Sub
 
-    ''' <summary>Trace fields fill the part rows of keys taken from the trace, a part comment gives
-    ''' K2002 where that key is taken from the comment, a signed minus tolerance is kept as the host
-    ''' option says, a true position frame gives its X and Y components with half its tolerance, and
-    ''' the dimensions inside a toolkit command are read as the top-level ones.</summary>
+    ''' <summary>Trace fields fill the part rows of keys taken from the trace, a part comment of two
+    ''' lines gives K2002 where that key is taken from the comment, a signed minus tolerance is kept
+    ''' as the host option says, a true position frame gives its X and Y components with half its
+    ''' tolerance, and the dimensions inside a toolkit command are read as the top-level ones.</summary>
     <Fact>
     Public Sub TraceFieldsPartCommentsAndSignedMinusTolerancesAreReadAsTheKeyConfigurationAndHostSay()
         Dim keys As CollectionKeyFields = CollectionKeyFields.XmlDeserializeKeyFields(DataPath("Settings/Default.qdascfg.xml"))

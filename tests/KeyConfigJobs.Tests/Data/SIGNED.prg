@@ -1,8 +1,8 @@
-# BRACKET.prg with the host option MinusTolShowNeg=1 (minus tolerances of key-ins and feature control frames carry their sign), a true position frame and a toolkit command
+# BRACKET.prg with the host option MinusTolShowNeg=1 (minus tolerances of key-ins and feature control frames carry their sign), a two-line comment, a true position frame and a toolkit command
 part|name=BRACKET|serial=SN-0001|revision=B|guid=6F9619FF-8B86-D011-B42D-00C04FC964FF|DimensionDecimalPlaces=4|MinusTolShowNeg=1
 cmd|type=K_DIGITS|digits=3
 cmd|type=K_TRACE_FIELD|id=TRACE1|name=K1003|value=LOT-42
-cmd|type=1|id=C1|comment=1|line1=DIM1.X/Bore position X, DIM1.Y/Bore position Y
+cmd|type=1|id=C1|comment=1|line1=DIM1.X/Bore position X|line2=DIM1.Y/Bore position Y
 cmd|type=K_DIMENSION|id=DIM1|dimension=1|output=BOTH|units=MM|feat1=CIR1
 cmd|type=LOCATION_X_COMMAND|id=DIM1|dimension=1|location=1|axis=X|nominal=10|plus=0.1|minus=0.1
 cmd|type=LOCATION_Y_COMMAND|id=DIM1|dimension=1|location=1|axis=Y|nominal=20|plus=0.2|minus=0.05
