@@ -301,7 +301,7 @@ Partial Public Class frmMain
             Case "menuHelpContent"
                 MenuStripMain.Tag = ""
             Case "menuAbout"
-                MenuStripMain.Tag = "Q_DAS_Configurator_Menu_Bar.htm "
+                MenuStripMain.Tag = "Q_DAS_Configurator_Menu_Bar.htm"
         End Select
     End Sub
 
