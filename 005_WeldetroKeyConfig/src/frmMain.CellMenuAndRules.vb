@@ -88,6 +88,8 @@ Partial Public Class frmMain
                         dgvCharacteristicsData.Rows(rowIdx).Cells(colIndex).Value = origValue
                     End If
                     verifySingleCellValueChangeForCharData(rowIdx, colIndex, oldValue)
+                ElseIf dgvCharacteristicsData.Columns(colIndex).Name = "FileNumber" Then
+                    dgvCharacteristicsData.Rows(rowIdx).Cells("OrderInFile").Value = rowIdx + 1
                 End If
             Next
         Catch ex As Exception
@@ -377,8 +379,12 @@ Partial Public Class frmMain
 
         FullIDName = row.Cells("PcdId").FormattedValue.ToString
         ' Everything up to the last dot of PcdId is the dimension ID, so "DIM1.X" gives "DIM1". A
-        ' PcdId with no dot makes LastIndexOf return -1 and Substring throw.
-        GetDimensionID = FullIDName.Substring(0, FullIDName.LastIndexOf("."))
+        ' PcdId with no dot is used whole.
+        If FullIDName.LastIndexOf(".") >= 0 Then
+            GetDimensionID = FullIDName.Substring(0, FullIDName.LastIndexOf("."))
+        Else
+            GetDimensionID = FullIDName
+        End If
 
 
         data = CType(row.Tag, classCharacteristicData)

@@ -86,6 +86,8 @@ Public Class EditingTests
         Next
         Assert.Equal({"2", "ALL", "2", "ALL"}, Characteristics.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("FileNumber").Value)).ToArray())
         Assert.Equal({"1", "2"}, {CStr(Row("DIM1.X").Cells("OrderInFile").Value), CStr(Row("KEYIN1.D").Cells("OrderInFile").Value)})
+        CellMenu("dgvContext_TextCol_ValueForAll_Click", "KEYIN1.D", "FileNumber")
+        Assert.Equal({"1", "2", "3", "4"}, Characteristics.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("OrderInFile").Value)).ToArray())
         Assert.True(CBool(Member(Main, "IsFileDirty")))
     End Sub
 
