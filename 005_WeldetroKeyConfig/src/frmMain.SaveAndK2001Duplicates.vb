@@ -232,6 +232,8 @@ Partial Public Class frmMain
                 End If
 
                 K2001List.Add(strK2001Val)
+            Else
+                K2001List.Add(Nothing)
             End If
         Next
 
@@ -252,6 +254,7 @@ Partial Public Class frmMain
         Dim result As Boolean = False
         Dim K2001List As New List(Of String)
         For Each aRow As DataGridViewRow In Me.dgvCharacteristicsData.Rows
+            If aRow.Cells("K2001").Value Is Nothing Then Continue For
             Dim strK2001Val As String = aRow.Cells("K2001").Value.ToString
             If K2001List.Contains(strK2001Val) Then
                 result = True
@@ -290,9 +293,10 @@ Partial Public Class frmMain
     Private Function SaveFile() As Boolean
 
         ' The Finally block runs after every Return in the Try, so the write below happens
-        ' whenever a file name is set, including when the grid is empty or reading the grid
-        ' failed. Only the paths that leave gWeldetroDataFileName empty skip the write.
+        ' whenever a file name is set, including when the grid is empty. Only a failure in the
+        ' Try and the paths that leave gWeldetroDataFileName empty skip the write.
         SaveFile = False
+        Dim saveFailed As Boolean = False
 
         Try
 
@@ -345,13 +349,14 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
+            saveFailed = True
             Call gLogManager.Print("[Exception Error] Exception is thrown in menuSave.Click in frmMain, Error Message:" + ex.Message)
             MessageBox.Show(ex.Message, "SaveToolStripButton_Click", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         Finally
 
             '/***** Save the data to the desired xml file. *****/
             '/***** If the file name is blank, there was a problem creating it. *****/
-            If Not gWeldetroDataFileName = String.Empty Then
+            If Not gWeldetroDataFileName = String.Empty AndAlso Not saveFailed Then
 
                 myWeldetroData.PartData = myPartDataList
                 myWeldetroData.CharacteristicsData = myCharacteristicDataList
