@@ -536,8 +536,8 @@ Partial Public Class frmMain
             ' Matching uses the UID plus only the part of PcdId after its first dot. A change in
             ' front of that dot still finds the record, and the modified checks then report it as
             ' a PcdId change. Option Compare Text makes these string comparisons case-insensitive.
-            ' Both sides are always evaluated because this is And, not AndAlso.
-            If ccd.UID = charData.UID And GetAxisLetterStringFromPcdId(ccd.PcdId) = GetAxisLetterStringFromPcdId(charData.PcdId) Then
+            ' A searched record without a PcdId matches nothing.
+            If ccd.UID = charData.UID AndAlso charData.PcdId IsNot Nothing AndAlso GetAxisLetterStringFromPcdId(ccd.PcdId) = GetAxisLetterStringFromPcdId(charData.PcdId) Then
                 Return ccd
             End If
         Next
