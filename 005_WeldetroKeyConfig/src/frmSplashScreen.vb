@@ -72,6 +72,7 @@ Public NotInheritable Class frmSplashScreen
         End
 
 PasswordVerified:
+        frmPW.Dispose()
         Me.lblStatusMessage.Text = gRM.GetString("sVerifyingPassword") + "    OK!"
         Me.lblStatusMessage.Refresh()
 
