@@ -443,9 +443,9 @@ Public Class frmStudySettings
                     End If
                     Exit Sub
                 ElseIf Not (row.Cells(3).FormattedValue = "") Then
-                    ' When only a maximum is set, the default must be strictly below it. For
-                    ' example, default 10 with max 10 is cleared.
-                    If CType(row.Cells(1).FormattedValue, Integer) >= CType(row.Cells(3).FormattedValue, Integer) Then
+                    ' When only a maximum is set, the default must not exceed it. For
+                    ' example, default 11 with max 10 is cleared.
+                    If CType(row.Cells(1).FormattedValue, Integer) > CType(row.Cells(3).FormattedValue, Integer) Then
                         DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = ""
                     End If
                     Exit Sub
