@@ -57,6 +57,7 @@ Partial Public Class frmMain
                     'building up the Index of the class
 
                     With primaryClass
+                        .CmdCounter = intDimCounter
                         ' CmdType joins "FCF_" with the geometric type toggle value, so it records
                         ' the type, not the command. The same toggle drives the id suffix below.
                         .CmdType = "FCF_" & pcdCmd.GetToggleValue(ENUM_FIELD_TYPES.iFIELD_fcGEO_TYPE, 1)
