@@ -50,6 +50,7 @@ Partial Public Class frmMain
             ' A missing value falls back to 1 (Celsius); any stored value other than 1 is treated
             ' as Fahrenheit.
             tempComp = CInt(pcdmisRegKey.GetValue("TempCompCelsius", 1))
+            pcdmisRegKey.Close()
         End If
         'Return True (Celsius) only if the correct value is returned
 
