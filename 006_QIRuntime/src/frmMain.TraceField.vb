@@ -48,7 +48,7 @@ Partial Public Class frmMain
                 End If
 
                 '/// get setting values for this trace text tag
-                If strTraceField.Substring(0, 2) = "K1" Then
+                If strTraceField.StartsWith("K1", StringComparison.Ordinal) Then
                     ' Only tags that exist in the key field settings are stored. A tag missing
                     ' from the settings is dropped without any message.
                     keyFieldData = gWeldetroDataList.KeyFieldSettings.Search(strTraceField)
@@ -134,7 +134,7 @@ Partial Public Class frmMain
 
                 ' K2 tags are characteristic fields and go to the characteristic data, not the
                 ' part data.
-                If strTraceField.Substring(0, 2) = "K2" Then
+                If strTraceField.StartsWith("K2", StringComparison.Ordinal) Then
                     keyFieldData = gWeldetroDataList.KeyFieldSettings.Search(strTraceField)
 
                     '--- check whether this trace text tag is set for "trace"-command or dialog box
@@ -245,7 +245,7 @@ Partial Public Class frmMain
 
                 ' K0 tags are also written to the first characteristic entry, so they share the
                 ' same precondition of a non-empty characteristics list.
-                If strTraceField.Substring(0, 2) = "K0" Then
+                If strTraceField.StartsWith("K0", StringComparison.Ordinal) Then
                     keyFieldData = gWeldetroDataList.KeyFieldSettings.Search(strTraceField)
 
                     '--- check whether this trace text tag is set for "trace"-command or dialog box
