@@ -103,7 +103,7 @@ Module modWeldetroExport
             ' The name is built once and shared by every stage through the module field. In the
             ' multi-file path each stage adds "_" and the file number to it.
             WeldetroAsciiFileNameWithoutExtName = CreateFileName(weldetroAsciiFileFolder)
-            If (WeldetroAsciiFileNameWithoutExtName Is Nothing) Then
+            If String.IsNullOrEmpty(WeldetroAsciiFileNameWithoutExtName) Then
                 MyFormMain.NotifyIcon1.ShowBalloonTip(5000, "", gRM.GetString("sUnableCreateFileName"), ToolTipIcon.Info)
                 SendMessageToPcdmisStatusBar("QI_Runtime throws error message: Unable to create a file name.")
                 MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & gRM.GetString("sUnableCreateFileName"),
@@ -191,7 +191,7 @@ Module modWeldetroExport
             End With
 
             WeldetroAsciiFileNameWithoutExtName = CreateFileName(weldetroAsciiFileFolder)
-            If (WeldetroAsciiFileNameWithoutExtName Is Nothing) Then
+            If String.IsNullOrEmpty(WeldetroAsciiFileNameWithoutExtName) Then
                 MyFormMain.NotifyIcon1.ShowBalloonTip(5000, "", gRM.GetString("sUnableCreateFileName"), ToolTipIcon.Info)
                 SendMessageToPcdmisStatusBar("QI_Runtime throws error message: Unable to create a file name.")
                 MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & gRM.GetString("sUnableCreateFileName"),
@@ -334,7 +334,7 @@ Module modWeldetroExport
             'Deserialize step by step
             MyWeldetroDataList = PcdWeldetro_ObjectLibrary.classWeldetroData.XmlDeserializeWeldetroData(xmlFileName)
             ' A data set with nothing marked writes no file and still counts as success.
-            If MyWeldetroDataList Is Nothing Or MyWeldetroDataList.CharacteristicsData.MarkedNone Then
+            If MyWeldetroDataList Is Nothing OrElse MyWeldetroDataList.CharacteristicsData.MarkedNone Then
                 Return True
             Else
                 'CheckingVerificationScrapRecut
@@ -798,7 +798,7 @@ Module modWeldetroExport
         As Boolean
 
         Dim i As Integer
-        Dim sw As System.IO.StreamWriter
+        Dim sw As System.IO.StreamWriter = Nothing
         Dim iExecutionCount As Integer
         Dim j As Integer
         Dim iCount As Integer
@@ -1125,6 +1125,7 @@ Module modWeldetroExport
 
             Return True
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
             SendMessageToPcdmisStatusBar("QI_Runtime throws error message: " & ex.Message)
             MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & ex.Message, "CreateDFD", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -1144,7 +1145,7 @@ Module modWeldetroExport
         As Boolean
 
         Dim i As Integer
-        Dim sw As System.IO.StreamWriter
+        Dim sw As System.IO.StreamWriter = Nothing
         Dim iExecutionCount As Integer
         Dim j As Integer
         Dim iCount As Integer
@@ -1455,6 +1456,7 @@ Module modWeldetroExport
 
             Return True
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
             SendMessageToPcdmisStatusBar("QI_Runtime throws error message: " & ex.Message)
             MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & ex.Message, "CreateDFD", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -1480,7 +1482,7 @@ Module modWeldetroExport
         As Boolean
 
         Dim i As Integer
-        Dim sw As System.IO.StreamWriter
+        Dim sw As System.IO.StreamWriter = Nothing
         Dim studyPrefix As String
         Dim iCount As Integer
 
@@ -1646,6 +1648,7 @@ Module modWeldetroExport
             Return True
 
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
             SendMessageToPcdmisStatusBar("QI_Runtime throws error message: " & ex.Message)
             MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & ex.Message, "CreateDFX", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -1665,7 +1668,7 @@ Module modWeldetroExport
         As Boolean
 
         Dim i As Integer
-        Dim sw As System.IO.StreamWriter
+        Dim sw As System.IO.StreamWriter = Nothing
         Dim studyPrefix As String
         Dim iCount As Integer
 
@@ -1823,6 +1826,7 @@ Module modWeldetroExport
             Return True
 
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
             SendMessageToPcdmisStatusBar("QI_Runtime throws error message: " & ex.Message)
             MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & ex.Message, "CreateDFX", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -1844,7 +1848,7 @@ Module modWeldetroExport
         As Boolean
 
         Dim sr, sr2 As System.IO.StreamReader
-        Dim sw As System.IO.StreamWriter
+        Dim sw As System.IO.StreamWriter = Nothing
 
         Dim sline As String
         Dim fileToBeChecked As String
@@ -1921,6 +1925,7 @@ Module modWeldetroExport
             End If
 
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
             SendMessageToPcdmisStatusBar("QI_Runtime throws error message: " & ex.Message)
             MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & ex.Message, "CreateFinalDFX1", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -1939,7 +1944,7 @@ Module modWeldetroExport
         As Boolean
 
         Dim sr, sr2 As System.IO.StreamReader
-        Dim sw As System.IO.StreamWriter
+        Dim sw As System.IO.StreamWriter = Nothing
 
         Dim sline As String
         Dim fileToBeChecked As String
@@ -2010,6 +2015,7 @@ Module modWeldetroExport
             End If
 
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
             SendMessageToPcdmisStatusBar("QI_Runtime throws error message: " & ex.Message)
             MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & ex.Message, "CreateFinalDFX2", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -2029,7 +2035,7 @@ Module modWeldetroExport
         As Boolean
 
         Dim sr, sr2 As System.IO.StreamReader
-        Dim sw As System.IO.StreamWriter
+        Dim sw As System.IO.StreamWriter = Nothing
 
         Dim sline As String
 
@@ -2037,7 +2043,7 @@ Module modWeldetroExport
             ' A new .dfq file is the description file followed by the value lines from ".dfx.tmp".
             ' The description must come first, because the value lines refer to characteristic
             ' numbers defined in it.
-            If Not System.IO.File.Exists(WeldetroAsciiFileNameWithoutExtName & "_" & strFileNumber & ".dfq") Then
+            If Not System.IO.File.Exists(WeldetroAsciiFileNameWithoutExtName & "_" & strFileNumber & If(isSuccessful, ".dfq", ".dfq____temp")) Then
                 If Not isSuccessful Then
                     sw = New System.IO.StreamWriter(WeldetroAsciiFileNameWithoutExtName & "_" & strFileNumber & ".dfq____temp", False, encoding)
                     sr = New System.IO.StreamReader(WeldetroAsciiFileNameWithoutExtName & "_" & strFileNumber & ".dfd____temp", encoding)
@@ -2101,6 +2107,7 @@ Module modWeldetroExport
             End If
 
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
             SendMessageToPcdmisStatusBar("QI_Runtime throws error message: " & ex.Message)
             MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & ex.Message, "CreateDFQ", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -2119,14 +2126,14 @@ Module modWeldetroExport
         As Boolean
 
         Dim sr, sr2 As System.IO.StreamReader
-        Dim sw As System.IO.StreamWriter
+        Dim sw As System.IO.StreamWriter = Nothing
 
         Dim sline As String
 
         Try
             ' A new .dfq is the .dfd content followed by the ".dfx.tmp" content. The existence
-            ' test always looks for ".dfq" without the "____temp" suffix.
-            If Not System.IO.File.Exists(WeldetroAsciiFileNameWithoutExtName & ".dfq") Then
+            ' test looks for the result name that isSuccessful selects.
+            If Not System.IO.File.Exists(WeldetroAsciiFileNameWithoutExtName & If(isSuccessful, ".dfq", ".dfq____temp")) Then
                 If Not isSuccessful Then
                     sw = New System.IO.StreamWriter(WeldetroAsciiFileNameWithoutExtName & ".dfq____temp", False, encoding)
                     sr = New System.IO.StreamReader(WeldetroAsciiFileNameWithoutExtName & ".dfd____temp", encoding)
@@ -2190,6 +2197,7 @@ Module modWeldetroExport
             End If
 
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
             SendMessageToPcdmisStatusBar("QI_Runtime throws error message: " & ex.Message)
             MessageBox.Show(My.Application.Info.AssemblyName & vbCrLf & vbCrLf & ex.Message, "CreateDFQ", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False

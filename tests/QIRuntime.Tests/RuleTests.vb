@@ -42,6 +42,23 @@ Public Class RuleTests
         Assert.Contains("0001.dfq", WrittenFiles())
     End Sub
 
+    ''' <summary>The trace field rule with an empty file name in the trace gives no name: the export says so and writes nothing.</summary>
+    <Fact>
+    Public Sub AnEmptyNameFromTheTraceWritesNoFile()
+        ChangeData(Sub(d)
+                       d.InterfaceSettings.InterfaceFileNameRule = False
+                       d.InterfaceSettings.TracefieldFileNameRule = True
+                   End Sub)
+        File.AppendAllText(PartProgram, "cmd|type=K_TRACE_FIELD|id=TR2|name=FILENAME|value=" & vbLf)
+        OnOwnThread(Sub()
+                        AnswerMessages()
+                        ExportOnce("StandardProduction")
+                    End Sub)
+
+        Assert.EndsWith("Unable to create file name.", Assert.Single(Messages))
+        Assert.False(File.Exists(".dfq"))
+    End Sub
+
     <Fact>
     Public Sub EachFileNumberGetsItsOwnFileWithTheCharacteristicsMarkedForAll()
         ChangeData(Sub(d)
@@ -105,6 +122,18 @@ Public Class RuleTests
         Assert.Equal(JobTests.ExampleLines.Concat(JobTests.ExampleLines.Skip(18)).ToArray(), Lines("Part1.dfq"))
         Assert.True(File.Exists(Path.Combine(Folder, "Part1_00001.WeldetroData.xml")))
         Assert.True(File.Exists(Path.Combine(Folder, "Part1_00002.WeldetroData.xml")))
+    End Sub
+
+    ''' <summary>A run that ends without success exports into the temporary .dfq, and a second one appends to it.</summary>
+    <Fact>
+    Public Sub ASecondUnsuccessfulRunAppendsItsValuesToTheTemporaryDfq()
+        For run As Integer = 1 To 2
+            Assert.True(Start(DataFile, "Type1", OutFolder))
+            Dim part As Object = [Module]("modGlobalDeclarations").GetField("gPcdPart", Any).GetValue(Nothing)
+            Assert.True(CBool(Invoke(Window, "ReadPartProgram", part)) AndAlso CBool(Invoke(Window, "GenerateWeldetroAsciiFile", False)))
+        Next
+
+        Assert.Equal(JobTests.ExampleLines.Concat(JobTests.ExampleLines.Skip(18)).ToArray(), Lines("Part1.dfq____temp"))
     End Sub
 
 End Class
