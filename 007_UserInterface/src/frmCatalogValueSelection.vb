@@ -58,10 +58,13 @@ Partial Public Class frmCatalogValueSelection
 
         If IO.File.Exists(sFileName) Then
             Try
-                ' If the file cannot be read, the catalog created at declaration stays in place
-                ' and loading continues without a message.
+                ' If the file cannot be read, a message is shown, OK is disabled and loading stops.
                 MyCurrentCatalogs = classWeldetroMainCatalog.XmlDeserializeclassWeldetroMainCatalog(sFileName)
             Catch ex As Exception
+                MessageBox.Show(sFileName & " " & ex.Message, "frmCatalogValueSelection_Load", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                btnOK.Enabled = False
+                Me.Cursor = Cursors.Default
+                Exit Sub
             End Try
         Else
             ' On a missing file the combo and grids stay empty and no combo item is selected.
@@ -236,6 +239,7 @@ Partial Public Class frmCatalogValueSelection
         If gSelectedCatalog = "K4240" Then
             'Bring the selected values into the line with the selected PP
             dgvCatalogValues1.Rows(iSelectedRow).Cells("colSelectedValues").Value = ""
+            dgvCatalogValues1.Rows(iSelectedRow).Cells("colChecked").Value = False
             For Each dataRow As DataGridViewRow In dgvProcessParameterValue.Rows
                 ' The check columns have NullValue False, so an unset check cell formats as False
                 ' and CBool accepts it.

@@ -63,8 +63,11 @@ Public Class Jobs
         Assert.Equal("[1 0]", KeyRow(Grid, "K0062").Cells(2).Value)
     End Sub
 
-    <Fact>
-    Public Sub ProcessParameterValuesOfTwoParametersAreChosenByClickingEachParameterRow()
+    ''' <summary>Values of two parameters are ticked row by row; unticking every value of the first again drops it.</summary>
+    <Theory>
+    <InlineData(False, "[1 1,2 3]")>
+    <InlineData(True, "[2 3]")>
+    Public Sub ProcessParameterValuesOfTwoParametersAreChosenByClickingEachParameterRow(ByVal untickFirst As Boolean, ByVal expected As String)
         File.AppendAllLines(Path.Combine(Path.GetDirectoryName(DataFile), "catalog.dfd"),
                             {"K4242/2 Humidity", "K4249/2 2", "K4249/2 3", "K4245/1 20 C", "K4245/2 40 %", "K4245/3 60 %"})
         SelectPartProgram()
@@ -72,19 +75,29 @@ Public Class Jobs
             Sub(c)
                 Dim parameters As DataGridView = Ctl(Of DataGridView)(c, "dgvCatalogValues1")
                 Dim values As DataGridView = Ctl(Of DataGridView)(c, "dgvProcessParameterValue")
+                Dim clickRow As Action(Of Integer) =
+                    Sub(index)
+                        ' a click on the row: the toolkit clears the selection before it selects the row
+                        Dim cell As Drawing.Rectangle = parameters.GetCellDisplayRectangle(1, index, False)
+                        Dim press As New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0)
+                        Invoke(parameters, "OnMouseDown", press)
+                        Invoke(parameters, "OnMouseUp", press)
+                    End Sub
                 For Each row As DataGridViewRow In parameters.Rows
-                    ' a click on the row: the toolkit clears the selection before it selects the row
-                    Dim cell As Drawing.Rectangle = parameters.GetCellDisplayRectangle(1, row.Index, False)
-                    Dim press As New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0)
-                    Invoke(parameters, "OnMouseDown", press)
-                    Invoke(parameters, "OnMouseUp", press)
+                    clickRow(row.Index)
                     values.Rows(values.Rows.Count - 1).Cells("colSelect").Value = True
                 Next
+                If untickFirst Then
+                    clickRow(0)
+                    For Each value As DataGridViewRow In values.Rows
+                        value.Cells("colSelect").Value = False
+                    Next
+                End If
                 Click(c, "btnOK")
             End Sub)
         RunJob(Sub() Invoke(Main, "dgvKeySettings_CellClick", Grid, New DataGridViewCellEventArgs(4, KeyRow(Grid, "K0062").Index)))
         Assert.Empty(Messages)
-        Assert.Equal("[1 1,2 3]", KeyRow(Grid, "K0062").Cells(2).Value)
+        Assert.Equal(expected, KeyRow(Grid, "K0062").Cells(2).Value)
     End Sub
 
     <Fact>
