@@ -154,6 +154,10 @@ Partial Public Class frmMain
         Try
             'ensure that all processes have been terminated.
             Call modPcdFunctions.ReleasePCD()
+        Catch ex As Exception
+
+        End Try
+        Try
             Call SynchronizeOpenStudyXmlFileWithStudiesData()
         Catch ex As Exception
 
