@@ -148,6 +148,13 @@ Partial Public Class frmMain
                             If Not System.IO.File.Exists(myStrQIRuntime) Then
                                 MessageBox.Show(My.Application.Info.DirectoryPath & "\" & gRM.GetString("sQIRuntimeNotExist"))
                                 ' Leaving here means the part program is loaded but not executed.
+                                ProgressBar.Visible = False
+                                btnAbort.Enabled = False
+                                btnPause_Continue.Enabled = False
+                                btnStart.Enabled = True
+                                Me.Cursor = Cursors.Default
+                                MainStatusMessage = gRM.GetString("sReady")
+                                StatusMessageLabel.Text = MainStatusMessage
                                 Exit Sub
                             End If
 
@@ -443,7 +450,8 @@ Partial Public Class frmMain
 
             ' Builds yyyyMMdd_HHmmss with each part padded to two digits, e.g. month 3 becomes
             ' "03".
-            Dim stringDate As String = Now.Year.ToString & Now.Month.ToString.PadLeft(2, "0"c) & Now.Day.ToString.PadLeft(2, "0"c) & "_" & Now.Hour.ToString.PadLeft(2, "0"c) & Now.Minute.ToString.PadLeft(2, "0"c) & Now.Second.ToString.PadLeft(2, "0"c)
+            Dim myNow As Date = Now
+            Dim stringDate As String = myNow.Year.ToString & myNow.Month.ToString.PadLeft(2, "0"c) & myNow.Day.ToString.PadLeft(2, "0"c) & "_" & myNow.Hour.ToString.PadLeft(2, "0"c) & myNow.Minute.ToString.PadLeft(2, "0"c) & myNow.Second.ToString.PadLeft(2, "0"c)
 
             ' Insert into Current Studies list
             Dim myStudy As New classStudy
