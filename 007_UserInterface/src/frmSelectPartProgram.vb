@@ -65,9 +65,11 @@ Public Class frmSelectPartProgram
 
         'Füllt die StudyName ComboBox
         cboStudyName.Items.Clear()
-        For Each myItem In _activeStudiesList
-            cboStudyName.Items.Add(myItem.StudyName)
-        Next
+        If _activeStudiesList IsNot Nothing Then
+            For Each myItem In _activeStudiesList
+                cboStudyName.Items.Add(myItem.StudyName)
+            Next
+        End If
 
         cboStudyName.SelectedText = ""
 
@@ -158,8 +160,8 @@ SelectPartProgram:
 
 
     ''' <summary>
-    ''' Sets txtFBMPath and the global gstrFBMName together. btnOK is recalculated only by the other
-    ''' handlers that call isAllInputValid.
+    ''' Sets txtFBMPath and the global gstrFBMName together, then recalculates btnOK through
+    ''' isAllInputValid.
     ''' </summary>
     Private Sub btnFBMSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFBMSelect.Click
         Dim dlgPartProgram As New OpenFileDialog
@@ -181,6 +183,7 @@ SelectPartProgram:
             txtFBMPath.Text = dlgPartProgram.FileName
             gstrFBMName = dlgPartProgram.FileName
         End If
+        btnOK.Enabled = isAllInputValid()
 
     End Sub
 
@@ -256,8 +259,11 @@ SelectPartProgram:
 
             Else
                 MessageBox.Show(gRM.GetString("sNoWeldetroDataExist"), "PPButton_Click", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                ' Returns with the grids still holding their previous content and
+                ' Returns with both grids cleared, btnOK disabled and
                 ' WeldetroDataLoadComplete still False.
+                dgvFeatureList.Rows.Clear()
+                dgvWeldetroData.Rows.Clear()
+                btnOK.Enabled = False
                 Exit Sub
 
             End If
@@ -276,6 +282,7 @@ SelectPartProgram:
 
     Private Sub chkUseFeatureBasedMeasurement_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkUseFeatureBasedMeasurement.CheckedChanged
         grpFBMSetting.Enabled = chkUseFeatureBasedMeasurement.Checked
+        btnOK.Enabled = isAllInputValid()
     End Sub
 
     ''' <summary>
@@ -337,6 +344,10 @@ SelectPartProgram:
         If System.IO.File.Exists(gsGlobalSettingsPath + "\" + _activeStudyType.ToString + ".StudySettings.XML") Then
 
             myStudyKeySetting = classStudyKeySettings.XmlDeserializeStudyKeySettings(gsGlobalSettingsPath + "\" + _activeStudyType.ToString + ".StudySettings.XML")
+
+            If Not IsNumeric(myActiveRow.Cells(2).FormattedValue.ToString) Then
+                Return
+            End If
 
             Select Case myActiveRow.Cells(0).FormattedValue.ToString
                 Case "K2205"
@@ -1344,7 +1355,7 @@ SelectPartProgram:
 
                             Case Else
                                 'Die Catalog Einträge müssen aus den Definitionen des Catalogs gelesen werden
-                                Dim myCatalogDefinitionList As PcdWeldetro_ObjectLibrary.CollectionWeldetroCatalogValues
+                                Dim myCatalogDefinitionList As New PcdWeldetro_ObjectLibrary.CollectionWeldetroCatalogValues
                                 Dim myDgvComboCellCatalogValue As New DataGridViewComboBoxCell
 
                                 myDgvComboCellCatalogValue.Value = ""
@@ -1547,13 +1558,13 @@ SelectPartProgram:
 
                             dgvWeldetroData.Rows(item.Index).Visible = True
 
-                            ' Item(1) is read only when Item(0) has no value, and then at least
-                            ' two characteristics must exist.
+                            ' Item(1) is read only when Item(0) has no value and a second
+                            ' characteristic exists.
                             If myWeldetroData.CharacteristicsData.Item(0).K2205 <> "" Then
                                 item.Cells(2).Value = myWeldetroData.CharacteristicsData.Item(0).K2205
                                 item.Cells(2).ReadOnly = True
                                 item.Cells(2).Style.BackColor = Color.LightGray
-                            ElseIf myWeldetroData.CharacteristicsData.Item(1).K2205 <> "" Then
+                            ElseIf myWeldetroData.CharacteristicsData.Count > 1 AndAlso myWeldetroData.CharacteristicsData.Item(1).K2205 <> "" Then
                                 item.Cells(2).Value = myWeldetroData.CharacteristicsData.Item(1).K2205
                                 item.Cells(2).ReadOnly = True
                                 item.Cells(2).Style.BackColor = Color.LightGray
@@ -1598,7 +1609,7 @@ SelectPartProgram:
                                 item.Cells(2).Value = myWeldetroData.CharacteristicsData.Item(0).K2213
                                 item.Cells(2).ReadOnly = True
                                 item.Cells(2).Style.BackColor = Color.LightGray
-                            ElseIf myWeldetroData.CharacteristicsData.Item(1).K2213 <> "" Then
+                            ElseIf myWeldetroData.CharacteristicsData.Count > 1 AndAlso myWeldetroData.CharacteristicsData.Item(1).K2213 <> "" Then
                                 item.Cells(2).Value = myWeldetroData.CharacteristicsData.Item(1).K2213
                                 item.Cells(2).ReadOnly = True
                                 item.Cells(2).Style.BackColor = Color.LightGray
@@ -1641,7 +1652,7 @@ SelectPartProgram:
                                 item.Cells(2).Value = myWeldetroData.CharacteristicsData.Item(0).K2220
                                 item.Cells(2).ReadOnly = True
                                 item.Cells(2).Style.BackColor = Color.LightGray
-                            ElseIf myWeldetroData.CharacteristicsData.Item(1).K2220 <> "" Then
+                            ElseIf myWeldetroData.CharacteristicsData.Count > 1 AndAlso myWeldetroData.CharacteristicsData.Item(1).K2220 <> "" Then
                                 item.Cells(2).Value = myWeldetroData.CharacteristicsData.Item(1).K2220
                                 item.Cells(2).ReadOnly = True
                                 item.Cells(2).Style.BackColor = Color.LightGray
@@ -1683,7 +1694,7 @@ SelectPartProgram:
                                 item.Cells(2).Value = myWeldetroData.CharacteristicsData.Item(0).K2221
                                 item.Cells(2).ReadOnly = True
                                 item.Cells(2).Style.BackColor = Color.LightGray
-                            ElseIf myWeldetroData.CharacteristicsData.Item(1).K2221 <> "" Then
+                            ElseIf myWeldetroData.CharacteristicsData.Count > 1 AndAlso myWeldetroData.CharacteristicsData.Item(1).K2221 <> "" Then
                                 item.Cells(2).Value = myWeldetroData.CharacteristicsData.Item(1).K2221
                                 item.Cells(2).ReadOnly = True
                                 item.Cells(2).Style.BackColor = Color.LightGray
@@ -1723,7 +1734,7 @@ SelectPartProgram:
                                 item.Cells(2).Value = myWeldetroData.CharacteristicsData.Item(0).K2222
                                 item.Cells(2).ReadOnly = True
                                 item.Cells(2).Style.BackColor = Color.LightGray
-                            ElseIf myWeldetroData.CharacteristicsData.Item(1).K2222 <> "" Then
+                            ElseIf myWeldetroData.CharacteristicsData.Count > 1 AndAlso myWeldetroData.CharacteristicsData.Item(1).K2222 <> "" Then
                                 item.Cells(2).Value = myWeldetroData.CharacteristicsData.Item(1).K2222
                                 item.Cells(2).ReadOnly = True
                                 item.Cells(2).Style.BackColor = Color.LightGray
