@@ -90,11 +90,11 @@ Public Class frmSetup
 
             'Deserialization catalog XML
             Try
-                ' If the catalog cannot be read, the error is dropped and catalogValues stays
+                ' If the catalog cannot be read, the error is shown and catalogValues stays
                 ' Nothing, so the list gets only the blank entry below.
                 catalogValues = classWeldetroMainCatalog.XmlDeserializeclassWeldetroMainCatalog(gsCatalogPath & "\K4070.WeldetroCatalog.xml").CatalogValues
             Catch ex As Exception
-
+                MessageBox.Show(Me, gsCatalogPath & "\K4070.WeldetroCatalog.xml " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End Try
 
             'Add machine number to Gage Number combobox
