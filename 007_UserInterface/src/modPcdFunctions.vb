@@ -70,7 +70,7 @@ Module modPcdFunctions
                 Exit Sub 'No
             End If
 
-            PcdParts.CloseAll() 'Close all open parts in PCDMIS.
+            If PcdParts IsNot Nothing Then PcdParts.CloseAll() 'Close all open parts in PCDMIS.
             ' Quits PC-DMIS even when fctStartPCD attached to an instance it did not start.
             PcdApp.Quit() 'Release allocated PCDMIS resources and Windows resources.
 
