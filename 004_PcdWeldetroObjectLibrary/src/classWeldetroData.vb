@@ -144,9 +144,8 @@ Option Compare Text
     End Sub
     ' read xml from disk into object
     Public Shared Function XmlDeserializeWeldetroData(ByVal FileName As String) As classWeldetroData
-        ' Any failure is swallowed, such as a missing file, malformed XML or an unexpected root
-        ' element. A new instance is returned with every property Nothing or zero, so callers
-        ' cannot tell a failed load from empty data.
+        ' Any failure, such as a missing file, malformed XML or an unexpected root element, is
+        ' passed on to the caller.
         Try
             Dim x As System.Xml.Serialization.XmlSerializer = _
                       New System.Xml.Serialization.XmlSerializer(GetType(classWeldetroData))
@@ -163,8 +162,7 @@ Option Compare Text
 
             Return CType(obj, classWeldetroData)
         Catch ex As Exception
-            Dim oWeldetroData As New classWeldetroData
-            Return oWeldetroData
+            Throw
         End Try
     End Function
 

@@ -148,8 +148,8 @@ Partial Public Class frmMain
               My.Settings.strLastPartPrg = gstrActivePPName
               My.Settings.Save()
 
-              ' If deserializing fails, a message is shown and the handler exits without
-              ' writing any data file.
+              ' If deserializing fails, a message is shown, the main window is reset to no part
+              ' program and the handler exits without writing any data file.
               gMyWeldetroData = classWeldetroData.XmlDeserializeWeldetroData(gstrActiveWeldetroDataFileName)
 
               gMyCharacteristicsDataSettings = gMyWeldetroData.CharacteristicsData
@@ -158,6 +158,7 @@ Partial Public Class frmMain
 
             Catch ex As Exception
               MessageBox.Show(ex.Message, My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+              InitializeMainPanels()
               Exit Sub
 
             End Try

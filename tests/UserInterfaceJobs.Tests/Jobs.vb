@@ -211,6 +211,21 @@ Public Class Jobs
     End Sub
 
     <Fact>
+    Public Sub AStudyWhoseDataFileCannotBeReadIsAnnouncedAndNotWrittenOver()
+        Invoke(Main, "Study_Type2ToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        SelectNewStudy("GRR-3", New Dictionary(Of String, String) From {{"K2205", "2"}, {"K2220", "1"}, {"K2221", "2"}})
+        Dim studyFile As String = CStr(GetGlobal("gstrActiveWeldetroDataFileName"))
+        Click(Main, "btnInterruptStudy")
+        SelectPartProgram()
+        SelectPartProgram(Sub(d)
+                              Ctl(Of ComboBox)(d, "cboStudyName").SelectedItem = "GRR-3"
+                              File.WriteAllText(studyFile, "<broken")
+                          End Sub)
+        Assert.NotEmpty(Messages)
+        Assert.False(Ctl(Of Button)(Main, "btnStart").Enabled)
+    End Sub
+
+    <Fact>
     Public Sub SetupIsSavedAndItsMachineNumberBecomesK0012()
         SelectPartProgram() ' imports the catalogs, K4070 among them
         WhenShown(Of UserInterface.frmSetup)(
