@@ -106,10 +106,11 @@ Partial Public Class frmMain
             If myValue.Trim.Length > myMaxLength Then
                 dgvPartData.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText = gRM.GetString("sOutOfMaxLimitation")
                 IncreaseErrorCount()
-            Else
+            ElseIf dgvPartData.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText = gRM.GetString("sOutOfMaxLimitation") Then
+                ' Only the length error is cleared and uncounted here. The value change has already
+                ' done so for any error of a non-blank value, and a blank mandatory value keeps its
+                ' mandatory error.
                 dgvPartData.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText = ""
-                ' The error count is lowered only while it is above zero. This keeps it from going
-                ' negative when a valid cell had no error before.
                 If HasError() Then
                     DecreaseErrorCount()
                 End If
@@ -120,14 +121,19 @@ Partial Public Class frmMain
                 ' The date is parsed with the current culture's rules. Any text that CDate rejects
                 ' is marked as a wrong date format.
                 Dim myDate As Date = CDate(myValue.Trim)
-                dgvPartData.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText = ""
-                If HasError() Then
+                ' Only an error the cell still shows is uncounted.
+                If dgvPartData.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText <> "" And HasError() Then
                     DecreaseErrorCount()
                 End If
+                dgvPartData.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText = ""
             Catch ex As Exception
                 gLogManager.Print("[Exception Error] Exception is thrown in dgvPartData.CellEndEdit in frmMain, Error Message:The Date Format is incorrect,Row=" + e.RowIndex.ToString + ",Col=" + e.ColumnIndex.ToString)
-                dgvPartData.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText = "The Date Format is incorrect"
-                IncreaseErrorCount()
+                ' A cell that already shows an error, such as a blank mandatory one, keeps it and
+                ' is counted once.
+                If dgvPartData.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText = "" Then
+                    dgvPartData.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText = "The Date Format is incorrect"
+                    IncreaseErrorCount()
+                End If
                 UpdateErrorCounterOnStatusbar()
             End Try
         End If
@@ -284,10 +290,10 @@ Partial Public Class frmMain
                         MyDate = CDate(myValue)
                 End Select
                 'If successful, no exception was thrown, clear the error if any
-                dgvCharacteristicsData.Rows(rowIndex).Cells(columnIndex).ErrorText = ""
-                If HasError() Then
+                If dgvCharacteristicsData.Rows(rowIndex).Cells(columnIndex).ErrorText <> "" And HasError() Then
                     DecreaseErrorCount()
                 End If
+                dgvCharacteristicsData.Rows(rowIndex).Cells(columnIndex).ErrorText = ""
             Catch ex As Exception
                 'The data is invalid
                 gLogManager.Print("[Exception Error] Exception is thrown in dgvCharacteristicData.CellEndEdit in frmMain, Error Message: Invalid Data Format,Row=" + rowIndex.ToString + ",Col=" + columnIndex.ToString)

@@ -62,6 +62,14 @@ Public Class EditingTests
             CType(Member(form, "btnReplace"), Button).PerformClick()
             Assert.Equal(Row("FCF1.PLN1.FLATNESS").Cells("K2001"), Characteristics.CurrentCell)
             CType(Member(form, "btnReplace"), Button).PerformClick()
+            ' each layout is applied once, however often its button is clicked
+            Dim heights As New List(Of Integer)
+            For Each button As String In {"QuickReplaceButton", "QuickFindButton", "QuickFindButton", "QuickReplaceButton"}
+                heights.Add(form.Height)
+                CType(Member(form, button), ToolStripButton).PerformClick()
+            Next
+            Assert.Equal({heights(0), heights(0), heights(2), heights(2)}, heights)
+            Assert.Equal(heights(0), form.Height)
         End Using
 
         Dim fcf As DataGridViewRow = Row("FCF1.PLN1.FLATNESS")
@@ -146,6 +154,9 @@ Public Class EditingTests
         Dim keys As PcdWeldetro_ObjectLibrary.CollectionKeyFields = PcdWeldetro_ObjectLibrary.CollectionKeyFields.XmlDeserializeKeyFields(DataPath("Settings/Default.qdascfg.xml"))
         keys.Search("K2411").Status = True
         keys.Search("K2212").Mandatory = True
+        keys.Search("K1001").Mandatory = True
+        keys.Search("K1343").Status = True
+        keys.Search("K1343").Mandatory = True
         keys.XMLSerializeKeyFields(DataPath("Settings/Default.qdascfg.xml"))
         StartAndNew("BRACKET.prg")
         Dim rm As Resources.ResourceManager = CType(GetGlobal("gRM"), Resources.ResourceManager)
@@ -174,5 +185,26 @@ Public Class EditingTests
         k1900.Cells(1).Value = New String("x"c, 256)
         Invoke(Main, "dgvPartData_CellEndEdit", part, New DataGridViewCellEventArgs(1, k1900.Index))
         Assert.Equal(rm.GetString("sOutOfMaxLimitation"), k1900.Cells(1).ErrorText)
+
+        ' the error count changes only with the errors the cells show
+        Dim partEdit = Sub(key As String, value As String)
+                           Dim cell As DataGridViewCell = part.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = key).Cells(1)
+                           cell.Value = value
+                           Invoke(Main, "dgvPartData_CellEndEdit", part, New DataGridViewCellEventArgs(1, cell.RowIndex))
+                       End Sub
+        Dim errors As Func(Of Integer) = Function() CType(Member(Main, "m_ErrorCounter"), ErrorCounter).Count
+        Dim count As Integer = errors()
+        edit("K2022", "5")
+        partEdit("K1002", "Bracket")
+        Assert.Equal(count, errors())
+        partEdit("K1900", "short")
+        partEdit("K1001", "4711")
+        partEdit("K1343", "2026-12-15")
+        Assert.Equal(count - 2, errors())
+        partEdit("K1001", "")
+        partEdit("K1343", "")
+        Assert.Equal(count, errors())
+        Assert.Equal({rm.GetString("sMandatoryField"), rm.GetString("sMandatoryField")},
+                     {"K1001", "K1343"}.Select(Function(k) part.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = k).Cells(1).ErrorText).ToArray())
     End Sub
 End Class
