@@ -624,13 +624,16 @@ Partial Public Class frmMain
         'check if program file and xml file exist
 
         If File.Exists(gWeldetroDataFileName) And File.Exists(PathWeldetroFile + "\" + PrgFilename) Then
+            ' Copies of these files already in the chosen folder are replaced. The folder of the
+            ' files themselves already holds them, so nothing is copied there.
+            If PathWeldetroFile = NewPathForWeldetroFiles Then Return
             'copy both files
-            File.Copy(OrgPathWeldetroFile, NewPathForWeldetroFiles + "\" + OldWeldetroFileName)
-            File.Copy(PathWeldetroFile + "\" + PrgFilename, NewPathForWeldetroFiles + "\" + PrgFilename)
+            File.Copy(OrgPathWeldetroFile, NewPathForWeldetroFiles + "\" + OldWeldetroFileName, True)
+            File.Copy(PathWeldetroFile + "\" + PrgFilename, NewPathForWeldetroFiles + "\" + PrgFilename, True)
 
             'copy the cad file if exists
             If File.Exists(PathWeldetroFile + "\" + CADFileName) Then
-                File.Copy(PathWeldetroFile + "\" + CADFileName, NewPathForWeldetroFiles + "\" + CADFileName)
+                File.Copy(PathWeldetroFile + "\" + CADFileName, NewPathForWeldetroFiles + "\" + CADFileName, True)
             End If
         Else
             ' Each missing file gets its own message, so both messages can appear.

@@ -46,6 +46,13 @@ Public Class DataFileTests
         Choose(target)
         Invoke(Main, "CopyToMenuItem_Click", Nothing, EventArgs.Empty)
         Assert.Equal({"BRACKET.WeldetroData.xml", "BRACKET.cad", "BRACKET.prg"}, Directory.GetFiles(target).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal).ToArray())
+        ' a second copy replaces the first, and the files' own folder already holds them
+        File.WriteAllText(Path.Combine(Root, "parts", "BRACKET.cad"), "cad 2")
+        For Each folder As String In {target, Path.Combine(Root, "parts")}
+            Choose(folder)
+            Invoke(Main, "CopyToMenuItem_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("cad 2", File.ReadAllText(Path.Combine(folder, "BRACKET.cad")))
+        Next
 
         Dim chosen As String = Path.Combine(Root, "parts", "Other.WeldetroData.xml")
         Choose(chosen)
