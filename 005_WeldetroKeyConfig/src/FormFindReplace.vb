@@ -290,6 +290,9 @@ Public Class FormFindReplace
 
 
     Private Sub QuickFindButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuickFindButton.Click
+        ' The layout updates change Height relative to its current value, so the layout already
+        ' shown is not applied again.
+        If QuickFindButton.Checked Then Exit Sub
         QuickFindButton.Checked = True
         QuickReplaceButton.Checked = False
 
@@ -297,6 +300,7 @@ Public Class FormFindReplace
     End Sub
 
     Private Sub QuickReplaceButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuickReplaceButton.Click
+        If QuickReplaceButton.Checked Then Exit Sub
         QuickReplaceButton.Checked = True
         QuickFindButton.Checked = False
 
