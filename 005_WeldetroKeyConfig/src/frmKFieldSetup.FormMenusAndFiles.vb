@@ -387,6 +387,9 @@ Partial Public Class frmKFieldSetup
             UpdateStatusMessage("")
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            UpdateStatusMessage("")
+            Me.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message, gRM.GetString("sLoadXMLCfgFile"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
         Return True
