@@ -65,7 +65,7 @@ Public NotInheritable Class frmSplashScreen
         Do While frmPW.ShowDialog = Windows.Forms.DialogResult.OK
             ' The comparison is case-sensitive because ignoreCase is False, regardless of Option
             ' Compare Text.
-            If String.Compare(frmPW.txtPassword.Text, "QDASCFG", False) = 0 Then GoTo PasswordVerified
+            If String.Compare(frmPW.txtPassword.Text, My.Settings.strConfiguratorPassword, False) = 0 Then GoTo PasswordVerified
             frmPW.txtPassword.BackColor = Color.Red
         Loop
 

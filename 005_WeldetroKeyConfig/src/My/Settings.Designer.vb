@@ -115,6 +115,15 @@ Namespace My
                 Me("ParsedCatalogXMLFilesPath") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("QDASCFG")>  _
+        Public ReadOnly Property strConfiguratorPassword() As String
+            Get
+                Return CType(Me("strConfiguratorPassword"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
