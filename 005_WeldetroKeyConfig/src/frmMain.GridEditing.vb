@@ -43,7 +43,7 @@ Partial Public Class frmMain
             Case PCDLRN.OBTYPE.PCDLRN_FORMANGULARITY
                 myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.AN
             Case PCDLRN.OBTYPE.PCDLRN_FORMSQUARENESS
-                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.RD
+                myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.SQ
             Case PCDLRN.OBTYPE.PCDLRN_FORMCONICAL
                 myCharacteristicType = PcdWeldetro_ObjectLibrary.CharacteristicTypeEnum.Conicity
             Case PCDLRN.OBTYPE.PCDLRN_FORMPROFILE

@@ -115,12 +115,13 @@ Public Class EditingTests
     <Fact>
     Public Sub TheGMRuleBuildsK2001AndK2002FromAGMDimensionId()
         StartAndNew("GM.prg")
-        SelectRows("H0001__1A2_BORE.X", "H0001__1A2_BORE.Y")
+        SelectRows("H0001__1A2_BORE.X", "H0001__1A2_BORE.Y", "H0002__1A2_SQR.M")
         CellMenu("dgvContext_TextCol_ApplyGMRule_Click", "H0001__1A2_BORE.X", "K2001")
         CellMenu("dgvContext_TextCol_ApplyGMRule_Click", "H0001__1A2_BORE.X", "K2002")
 
         Assert.Equal({"H0001LX1A2", "Hole 0001 BORE"}, {Row("H0001__1A2_BORE.X").Cells("K2001").Value, Row("H0001__1A2_BORE.X").Cells("K2002").Value})
         Assert.Equal("H0001LY1A2", Row("H0001__1A2_BORE.Y").Cells("K2001").Value)
+        Assert.Equal("H0002SQ1A2", Row("H0002__1A2_SQR.M").Cells("K2001").Value)
     End Sub
 
     <Fact>
