@@ -281,11 +281,10 @@ Public Class FindReplaceManager
 
          Else
             If nlastCol = 1 Then
+               ' From the first column go to the last column of the row above. Example: (4,1) with 5
+               ' columns becomes (3,5). Above the first row, FindItem finds nothing.
                lastRow -= 1
-               If lastRow < 1 Then
-                  lastRow = 1
-               End If
-               lastCol = 1
+               lastCol = dataGridView.Rows(nlastRow - 1).Cells.Count
 
             Else
                ' Search up: step to the previous column in the same row.

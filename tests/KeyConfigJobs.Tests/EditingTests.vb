@@ -77,6 +77,33 @@ Public Class EditingTests
         Assert.Equal(fcf.Cells("K2002"), Characteristics.CurrentCell)
     End Sub
 
+    ''' <summary>Searching up from a match in the key column goes on at the value of the row above, and stops above the first row.</summary>
+    <Fact>
+    Public Sub FindNextSearchingUpGoesOnInTheRowAboveAndStopsAtTheTop()
+        StartAndNew("BRACKET.prg")
+        Dim part As DataGridView = CType(Member(Main, "dgvPartData"), DataGridView)
+        Dim first As String = CStr(part.Rows(0).Cells(0).Value), second As String = CStr(part.Rows(1).Cells(0).Value)
+        part.Rows(0).Cells(1).Value = second
+        part.CurrentCell = part.Rows(1).Cells(1)
+        Using form As New FormFindReplace(Main, FindReplaceModeEnum.FindMode, FindDateGirdViewTypeEnum.WELDETROData)
+            form.Show(Main)
+            CType(Member(form, "cboLookin"), ComboBox).SelectedIndex = 1
+            CType(Member(form, "chkMatchWholeWord"), CheckBox).Checked = True
+            CType(Member(form, "chkSearchUp"), CheckBox).Checked = True
+            CType(Member(form, "cboFindWhat"), ComboBox).Text = second
+            form.FindNext()
+            Assert.Equal(part.Rows(1).Cells(0), part.CurrentCell)
+            form.FindNext()
+            Assert.Equal(part.Rows(0).Cells(1), part.CurrentCell)
+            CType(Member(form, "cboFindWhat"), ComboBox).Text = first
+            form.FindNext()
+            Assert.Equal(part.Rows(0).Cells(0), part.CurrentCell)
+            Answer(DialogResult.OK)
+            form.FindNext()
+            Assert.Single(Messages)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheCellMenuSetsAValueForAllForAllMarkedAndForAllEmptyCells()
         StartAndNew("BRACKET.prg")
