@@ -311,7 +311,7 @@ Public Class FindReplaceManager
 
       ' Option Compare Text makes <> ignore case, so a change only in case keeps the current
       ' position. Grids are compared by reference.
-      Return m_SavedSearchText.Trim() <> searchText Or (Not ReferenceEquals(m_SavedDataGridView, dataGridView))
+      Return m_SavedSearchText <> searchText Or (Not ReferenceEquals(m_SavedDataGridView, dataGridView))
 
    End Function
 
