@@ -12,10 +12,10 @@
 ' the folder <temp>/pcdlrn-host, so that every attached program, in any process, sees it: the
 ' ApplicationObjectEvents object of each process polls that file and raises OnObjectExecuted for each
 ' newly executed command, then OnEndExecution. Application.StatusBar messages travel the same way
-' to OnUpdateStatusMessage. A process reports the runs that started after it started (also when it
-' asks for ApplicationEvents while or after such a run goes on), not older ones. Events are raised
-' on the thread that first asked for ApplicationEvents when it has a synchronization context (a
-' WinForms UI thread), else on a pool thread.
+' to OnUpdateStatusMessage. A process reports the runs that started after it started, with a second's
+' margin (also when it asks for ApplicationEvents while or after such a run goes on), not older ones.
+' Events are raised on the thread that first asked for ApplicationEvents when it has a synchronization
+' context (a WinForms UI thread), else on a pool thread.
 ' TerminationType sent with OnEndExecution: 1 when the run completed, 0 when it was cancelled
 ' (007 frmMain.3 EndMeasurement treats 1 as the normal end and every other value as a cancel).
 
@@ -204,9 +204,13 @@ Public Class ApplicationObjectEvents
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The process's start, a second early: the system gives it in clock ticks, some milliseconds
+    ''' off, and a caller that starts this process and then a run at once must see that run.
+    ''' </summary>
     Private Shared Function ProcessStartTicks() As Long
         Try
-            Return Process.GetCurrentProcess.StartTime.ToUniversalTime.Ticks
+            Return Process.GetCurrentProcess.StartTime.ToUniversalTime.AddSeconds(-1).Ticks
         Catch ex As Exception
             Return DateTime.UtcNow.Ticks
         End Try
