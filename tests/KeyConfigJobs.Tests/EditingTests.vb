@@ -215,8 +215,9 @@ Public Class EditingTests
         Assert.Equal(rm.GetString("sOutOfMaxLimitation"), k1900.Cells(1).ErrorText)
 
         ' the error count changes only with the errors the cells show
+        Dim partCell As Func(Of String, DataGridViewCell) = Function(key) part.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = key).Cells(1)
         Dim partEdit = Sub(key As String, value As String)
-                           Dim cell As DataGridViewCell = part.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = key).Cells(1)
+                           Dim cell As DataGridViewCell = partCell(key)
                            cell.Value = value
                            Invoke(Main, "dgvPartData_CellEndEdit", part, New DataGridViewCellEventArgs(1, cell.RowIndex))
                        End Sub
@@ -233,6 +234,6 @@ Public Class EditingTests
         partEdit("K1343", "")
         Assert.Equal(count, errors())
         Assert.Equal({rm.GetString("sMandatoryField"), rm.GetString("sMandatoryField")},
-                     {"K1001", "K1343"}.Select(Function(k) part.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = k).Cells(1).ErrorText).ToArray())
+                     {"K1001", "K1343"}.Select(Function(k) partCell(k).ErrorText).ToArray())
     End Sub
 End Class
